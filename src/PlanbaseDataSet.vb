@@ -1,0 +1,2 @@
+Partial Class PlanbaseDataSet
+End Class

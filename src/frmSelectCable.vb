@@ -19,6 +19,10 @@ Public Class frmSelectCable
         End If
     End Sub
 
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.Hide()
+    End Sub
+
     Private Sub lstCables_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstCables.SelectedIndexChanged
         Try
             If lstCables.SelectedIndex <> -1 Then

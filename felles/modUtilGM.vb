@@ -72,65 +72,6 @@ Namespace Gardeto.WinMap.Felles
             Return GetPreferenceSetIntValue("SmartLocatePixelTolerance")
         End Function
 
-        ''' <summary>
-        ''' Locates the objects at a point in the active map view and returns the nearest one that
-        ''' fits, or Nothing. lPixelTolerance 0 uses the user's tolerance; strFeatureClass and
-        ''' strGeometryType ("PointGeometry", "PolylineGeometry", ...) limit the objects when not
-        ''' empty; bHighlight highlights the object returned.
-        ''' </summary>
-        Public Function LocateObject(ByVal objPoint As PBasic.point, ByVal lPixelTolerance As Integer, ByVal strFeatureClass As String, _
-                                     ByVal strGeometryType As String, ByVal bHighlight As Boolean) As Object
-            Dim objMapView As MapviewLib.GMMapView = GeoMediaExtensions.GetMapView(gobjGeoApp)
-            Dim objLocatePoint As PBasic.PointGeometry
-            Dim objLocate As PBasic.SmartLocateService
-            Dim objLocated As PView.LocatedObjectsCollection
-            Dim objFound As Object = Nothing
-
-            If objMapView Is Nothing OrElse objPoint Is Nothing Then Return Nothing
-
-            objLocatePoint = NOCreateObject("GeoMedia.PointGeometry")
-            With objLocatePoint.Origin
-                .X = objPoint.X
-                .Y = objPoint.Y
-                .Z = objPoint.Z
-            End With
-            objLocate = NOCreateObject("GeoMedia.SmartLocateService")
-            If lPixelTolerance <= 0 Then lPixelTolerance = GetPixelToleranceSnap()
-            objLocate.PixelTolerance = lPixelTolerance
-            objLocated = NOCreateObject("GeoMedia.LocatedObjectsCollection")
-            objLocate.Locate(objLocatePoint, objMapView.Dispatch, objLocated)
-
-            ' The located objects come nearest first.
-            For i As Integer = 1 To objLocated.Count
-                If LocatedObjectFits(objLocated.Item(i), strFeatureClass, strGeometryType) Then
-                    objFound = objLocated.Item(i)
-                    Exit For
-                End If
-            Next
-            If bHighlight AndAlso objFound IsNot Nothing Then objMapView.HighlightedObjects.Add(objFound)
-
-            NOReleaseComObject(objLocated)
-            NOReleaseComObject(objLocate)
-            NOReleaseComObject(objLocatePoint)
-            Return objFound
-        End Function
-
-        ''' <summary>
-        ''' True when a located object is of the feature class and geometry type asked for ("" fits all).
-        ''' </summary>
-        Private Function LocatedObjectFits(ByVal objLocated As Object, ByVal strFeatureClass As String, ByVal strGeometryType As String) As Boolean
-            Dim objGeomObj As PView.GeometryObject = TryCast(objLocated, PView.GeometryObject)
-            If strFeatureClass <> "" Then
-                If objGeomObj Is Nothing Then Return False
-                If String.Compare(GeoMediaExtensions.FeatureClass(objGeomObj.Recordset), strFeatureClass, True) <> 0 Then Return False
-            End If
-            If strGeometryType <> "" Then
-                If objGeomObj Is Nothing OrElse objGeomObj.Geometry Is Nothing Then Return False
-                If String.Compare(objGeomObj.Geometry.Type, strGeometryType, True) <> 0 Then Return False
-            End If
-            Return True
-        End Function
-
     End Module
 
 End Namespace

@@ -244,6 +244,16 @@ Err_:
         mfrmSelectCable = Nothing
     End Sub
 
+    Public Sub New()
+        MyBase.New()
+        Class_Initialize_Renamed()
+    End Sub
+
+    Protected Overrides Sub Finalize()
+        Class_Terminate_Renamed()
+        MyBase.Finalize()
+    End Sub
+
 
 #End Region
 

@@ -14,6 +14,13 @@ Imports mapview3
 
 Partial Public Class EnergyUtils
 
+    ''' <summary>
+    ''' The calls below read a GeoMedia recordset; OleDbExtensions.GetInteger reads OLE DB.
+    ''' </summary>
+    Private Shared Function GetInteger(ByVal rs As GRecordset, ByVal strField As String, Optional ByVal lDefault As Integer = 0) As Integer
+        Return GeoMediaExtensions.GetInteger(rs, strField, lDefault)
+    End Function
+
 
 #Region "Values"
 

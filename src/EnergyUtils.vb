@@ -627,11 +627,11 @@ Err_Handler:
         Dim lSted_Nr As Integer
         lSted_Nr = GetCableStednrFromObjectId(lCableObjectID)
 
-        ' The update runs in its own transaction on mADOConn, apart from the GeoMedia connection,
-        ' so mADOConn must already be open.
-        mADOConn.BeginTrans()
-        mADOConn.Execute("UPDATE " & OpenNIS.CascadeAdmTableName() & " SET Type=" & lType & " WHERE STED_NR=" & lSted_Nr)
-        mADOConn.CommitTrans()
+        ' The update runs in its own transaction on gADOConn, apart from the GeoMedia connection,
+        ' so gADOConn must already be open (clsOpenNIS.Open_Base).
+        gADOConn.BeginTrans()
+        gADOConn.Execute("UPDATE " & OpenNIS.CascadeAdmTableName() & " SET Type=" & lType & " WHERE STED_NR=" & lSted_Nr)
+        gADOConn.CommitTrans()
 
 Err_Handler_Exit:
         Exit Sub

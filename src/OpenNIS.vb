@@ -1400,6 +1400,17 @@ ErrHandler:
         Return lst_ret
     End Function
 
+    ''' <summary>
+    ''' Locates the objects at the position and returns the first one of the featureclasses, or
+    ''' Nothing when none is found. The located objects stay highlighted only when bHighlight is set.
+    ''' </summary>
+    Public Shared Function LocateSingleFeature(ByVal x As Double, ByVal y As Double, ByVal bHighlight As Boolean, Optional ByVal featureclasses() As String = Nothing) As GRecordset
+        Dim found As List(Of GRecordset) = LocateFeatures(x, y, featureclasses)
+        If Not bHighlight Then GeoMediaExtensionsNIS.GetMapView.HighlightedObjects.Clear()
+        If found.Count = 0 Then Return Nothing
+        Return found(0)
+    End Function
+
     Public Enum FormPositions As Integer
         FP_UPPER_LEFT = 1
         FP_UPPER_RIGHT = 2

@@ -78,10 +78,13 @@ Public Class SnapWrap
         End Try
     End Sub
     '########################################################################################################################
-    Public ReadOnly Property MapView() As Object
+    Public Property MapView() As Object
         Get
             Return mobjMapView
         End Get
+        Set(ByVal Value As Object)
+            mobjMapView = Value
+        End Set
     End Property
 
     <CLSCompliant(False)>
@@ -201,6 +204,36 @@ Public Class SnapWrap
             Call NOFinalReleaseComObject(Located)
             Call NOFinalReleaseComObject(lLocateTest)
         End Try
+    End Function
+    '########################################################################################################################
+    ''' <summary>
+    ''' Locates what lies under Point in the map view, within lPixelTolerance pixels (0 takes the
+    ''' user's tolerance), of the feature class and geometry type asked for ("" takes any). Where
+    ''' several objects are found, the user picks one in the PickQuick dialog.
+    ''' </summary>
+    Private Function LocateObject(ByVal Point As Intergraph.GeoMedia.PBasic.point, ByVal lPixelTolerance As Integer, ByVal strFeatureClass As String, ByVal strGeometryType As String, ByVal bHighlight As Boolean) As Object
+        If lPixelTolerance <= 0 Then lPixelTolerance = GetPixelTolerance()
+        mobjPointGeometry.Origin.X = Point.X
+        mobjPointGeometry.Origin.Y = Point.Y
+        mobjPointGeometry.Origin.Z = Point.Z
+        mobjLocate.PixelTolerance = lPixelTolerance
+        mobjLocatedObjects.Clear()
+        mobjLocate.Locate(mobjPointGeometry, mobjMapView, mobjLocatedObjects)
+        For i As Integer = mobjLocatedObjects.Count To 1 Step -1
+            If (strFeatureClass <> "" AndAlso StrComp(GeoMediaExtensions.FeatureClass(mobjLocatedObjects.Item(i).Recordset), strFeatureClass, vbTextCompare) <> 0) Or _
+               (strGeometryType <> "" AndAlso StrComp(mobjLocatedObjects.Item(i).Geometry.Type, strGeometryType, vbTextCompare) <> 0) Then
+                mobjLocatedObjects.Remove(i)
+            End If
+        Next
+        Select Case mobjLocatedObjects.Count
+            Case 0
+                Return Nothing
+            Case 1
+                LocateObject = mobjLocatedObjects.Item(1)
+            Case Else
+                LocateObject = mPickQuick.PickObject(mobjLocatedObjects)
+        End Select
+        If bHighlight And Not LocateObject Is Nothing Then mobjMapView.HighlightedObjects.Add(LocateObject)
     End Function
     '########################################################################################################################
     Private Function GetWorldTolerance() As Double

@@ -334,6 +334,7 @@ Public Class TekOkLink
         End If
         If Not reader Is Nothing Then reader.Close()
         Return tableid
+        Return tableid
     End Function
 
 

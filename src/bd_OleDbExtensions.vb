@@ -18,6 +18,7 @@ Public Module OleDbExtensions
     ''' the query gives no row and when the first column is null, so callers test for "" rather than
     ''' for Nothing.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ExecuteScalar(connection As OleDbConnection, querystring As String, ParamArray queryparameters() As Object) As String
         Dim wasclosed As Boolean = (connection.State = ConnectionState.Closed)
         If wasclosed Then connection.Open()
@@ -61,6 +62,7 @@ Public Module OleDbExtensions
         End Try
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ExecuteReader(connection As OleDbConnection, querystring As String, ParamArray queryparameters() As Object) As OleDbDataReader
         If connection.State = ConnectionState.Closed Then connection.Open()
         Dim command = BindParameters(connection, querystring, queryparameters)
@@ -71,6 +73,7 @@ Public Module OleDbExtensions
     ''' The returned reader is already on the first row, or is Nothing when there are no rows. The
     ''' caller owns it and must close it.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ExecuteSingle(connection As OleDbConnection, querystring As String, ParamArray queryparameters() As Object) As OleDbDataReader
         Dim rs As OleDbDataReader = ExecuteReader(connection, querystring, queryparameters)
         If connection.State = ConnectionState.Closed Then connection.Open()
@@ -204,6 +207,7 @@ Public Module OleDbExtensions
         End If
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function HasData(reader As OleDbDataReader) As Boolean
         Return reader IsNot Nothing AndAlso reader.HasRows
     End Function
@@ -231,7 +235,8 @@ Public Module OleDbExtensions
     ''' Reads via text and CInt, which rounds half to even: "2.5" gives 2 and "3.5" gives 4. Null
     ''' gives defaultvalue.
     ''' </summary>
-    Public Function GetInteger(therow As OleDbDataReader, columnindex As Integer, Optional defaultvalue As Integer = 0) As Integer
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function GetInteger(therow As OleDbDataReader, Optional columnindex As Integer = 0, Optional defaultvalue As Integer = 0) As Integer
         Dim s As String = GetStr(therow, columnindex).Trim
         If s <> "" Then
             Return CInt(s)

@@ -39,3 +39,22 @@ End Class
 Public Class TypeHolder
 
 End Class
+
+Public Class CopNisObjType
+
+End Class
+
+Public Class CopNISObjInfo
+
+End Class
+
+Public Module modOpenNIS
+    Public gADOConn As ADODB.Connection
+    Public gstrConnectionString As String
+    Public gstrFontPath As String
+    Public gobjNisConnectionEditor As openNisConnEditor
+    Public gobjNisComponentEditor As openNisComponentEditor
+    Public gobjTypeChecker As TypeHolder
+    Public gobjDbConnection As New CascadeDatabaseConnection
+    Public gobjNisArchive As New OpNisArchive
+End Module

@@ -164,6 +164,15 @@ Namespace Intergraph.GeoMedia.GMService
     ''' <summary>The dialog that lets the user pick one of several located objects.</summary>
     <ProgId("GMService.PickQuickDialog")>
     Partial Public Class PickQuickDialog
+
+        ''' <summary>The 1-based place of the object the user picks (the test plays the user).</summary>
+        Public Property PickIndex As Integer = 1
+
+        ''' <summary>Shows the located objects and returns the one the user picks.</summary>
+        Public Function PickObject(ByVal locatedObjects As Global.Intergraph.GeoMedia.PView.LocatedObjectsCollection) As Object
+            Return locatedObjects.Item(PickIndex)
+        End Function
+
     End Class
 
 End Namespace

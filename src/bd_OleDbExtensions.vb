@@ -426,13 +426,13 @@ Public Module OleDbExtensions
             Case "true"
                 Return -1
             Case Else
-                Return CType(stringvalue, Integer)
+                Return CInt(Double.Parse(stringvalue, CultureInfo.InvariantCulture))
         End Select
     End Function
 
     Public Function String2Double(stringvalue As String) As Double
         stringvalue = stringvalue.ToLower.Replace(" ", "").Replace(DecimalSeparator, ".")
-        Return CType(stringvalue, Double)
+        Return Double.Parse(stringvalue, CultureInfo.InvariantCulture)
     End Function
 
 #End Region

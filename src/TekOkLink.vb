@@ -334,7 +334,6 @@ Public Class TekOkLink
         End If
         If Not reader Is Nothing Then reader.Close()
         Return tableid
-        Return tableid
     End Function
 
 

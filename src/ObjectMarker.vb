@@ -765,7 +765,7 @@ L2:
             ' default 2.0 gives 400 and 600, so style 2 points are half as large again.
             .Item("Size").Value = mdPointMarkSize * 200
             .Item("OverrideColor").Value = miColor
-            .Item("Translucency").Value = mlLinearTranslucency
+            .Item("Translucency").Value = mlPointTranslucency
             .Item("Source").Value = miHandleShape
         End With
 
@@ -1171,7 +1171,7 @@ L1:
         End Get
         Set(ByVal Value As Integer)
             mlAreaBackColor = Value
-            FillPointStyle()
+            FillAreaStyle()
         End Set
     End Property
 
@@ -1181,7 +1181,7 @@ L1:
         End Get
         Set(ByVal Value As Integer)
             mlAreaForeColor = Value
-            FillPointStyle()
+            FillAreaStyle()
         End Set
     End Property
 

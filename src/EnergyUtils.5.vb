@@ -538,7 +538,7 @@ ErrorHandler:
         If strID <> "" Then
             strSql = gstrObject_ID & " IN (" & strID & ")"
             iStep = "open rs " & strSql
-            pRs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strSql)
+            pRs = CreateTableRS(MapElConnection, TraceLinkTekOkTableName, strSql)
             If pRs.EOF And pRs.BOF Then
                 GoTo ExitSub
             End If

@@ -730,6 +730,7 @@ err_:
         If rs.EOF And rs.BOF Then GoTo Errh
         'Get digit value for catalog
         lCatalogValue = rs.GetInteger("KatalogerID", 0)
+        GetTekOkCatalogValue = lCatalogValue
 Errh:
 
         NOFinalReleaseComObject(rs)

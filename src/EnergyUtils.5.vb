@@ -697,7 +697,7 @@ ErrorHandler:
                 Return False
             ElseIf TypeOf (geom) Is PBasic.PolygonGeometry Then
                 MsgBox("Ulovlig geometri - PolygonGeometry", MsgBoxStyle.Exclamation, "IsObjectCable")
-                Return True
+                Return False
             ElseIf TypeOf (geom) Is PBasic.PolylineGeometry Then
                 Return True
             ElseIf TypeOf (geom) Is PBasic.RectangleGeometry Then

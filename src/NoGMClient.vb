@@ -189,8 +189,8 @@ error_handler:
         On Error GoTo error_handler
 
         'Open the table
-        strFilter = "SELECT KNUT_ID, KOMP_ID FROM NDS_KNUTEPUNKT WHERE KOMP_ID = " & lKompId
-        ' A separate handler lets a failure to open the table report the SQL that was used.
+        strFilter = "KOMP_ID = " & lKompId
+        ' A separate handler lets a failure to open the table report the filter that was used.
         On Error GoTo error_opentable
 
         rs = CreateTableRS(MapElConnection, "NDS_KNUTEPUNKT", strFilter)

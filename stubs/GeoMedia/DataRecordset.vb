@@ -282,9 +282,10 @@ Namespace Intergraph.GeoMedia.GDO
             If mPos < 0 Then mPos = mRows.Count
         End Sub
 
+        ''' <summary>Moves on, also from a row just deleted (even the last one left).</summary>
         Public Sub MoveNext()
             CheckOpen()
-            If EOF Then Throw New InvalidOperationException("No current record.")
+            If mPos >= mRows.Count Then Throw New InvalidOperationException("No current record.")
             mEditMode = 0
             mPos += 1
             While mPos < mRows.Count AndAlso mRows(mPos).Deleted

@@ -128,32 +128,13 @@ Namespace Intergraph.GeoMedia.GeoMedia
 
     End Class
 
-    ''' <summary>The open windows of the application.</summary>
+    ''' <summary>The open windows of the application (1-based).</summary>
     Partial Public Class Windows
-        Implements IEnumerable
-
-        Private mItems As New List(Of Object)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Object
-            Get
-                Return mItems(index - 1)
-            End Get
-        End Property
+        Inherits ItemList(Of Object)
 
         Public Sub Add(ByVal window As Object)
             mItems.Add(window)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
 
     End Class
 

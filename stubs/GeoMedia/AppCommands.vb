@@ -30,8 +30,8 @@ Namespace Intergraph.GeoMedia.GeoMedia
             mItems.Clear()
         End Sub
 
-        ''' <summary>Inserts before the 1-based position Before, after the position After, or at the end.</summary>
-        Protected Sub Insert(ByVal value As T, ByVal before As Object, ByVal after As Object)
+        ''' <summary>Inserts before the 1-based position Before, after the position After, or at the end; returns value.</summary>
+        Protected Function Insert(ByVal value As T, Optional ByVal before As Object = Nothing, Optional ByVal after As Object = Nothing) As T
             If IsGiven(before) Then
                 mItems.Insert(CInt(before) - 1, value)
             ElseIf IsGiven(after) Then
@@ -39,7 +39,8 @@ Namespace Intergraph.GeoMedia.GeoMedia
             Else
                 mItems.Add(value)
             End If
-        End Sub
+            Return value
+        End Function
 
         Private Shared Function IsGiven(ByVal value As Object) As Boolean
             Return value IsNot Nothing AndAlso Not TypeOf value Is System.Reflection.Missing
@@ -51,15 +52,35 @@ Namespace Intergraph.GeoMedia.GeoMedia
 
     End Class
 
+    ''' <summary>Base of the 1-based collections whose Item also takes the Name of an item (any case).</summary>
+    Partial Public MustInherit Class NamedItemList(Of T)
+        Inherits ItemList(Of T)
+
+        ''' <summary>By name or 1-based index.</summary>
+        Default Public Shadows ReadOnly Property Item(ByVal index As Object) As T
+            Get
+                If Not TypeOf index Is String Then Return MyBase.Item(CInt(index))
+                For Each v As T In mItems
+                    If String.Equals(CStr(CObj(v).Name), CStr(index), StringComparison.OrdinalIgnoreCase) Then Return v
+                Next
+                Return NotFound(CStr(index))
+            End Get
+        End Property
+
+        ''' <summary>What Item gives for a name not in the list: an error, unless the list says otherwise.</summary>
+        Protected Overridable Function NotFound(ByVal name As String) As T
+            Throw New ArgumentException("Item not found: " & name)
+        End Function
+
+    End Class
+
     ' ---- commands ----
 
     Partial Public Class Categories
         Inherits ItemList(Of Category)
 
         Public Function Add(ByVal name As String) As Category
-            Dim c As New Category With {.Name = name}
-            mItems.Add(c)
-            Return c
+            Return Insert(New Category With {.Name = name})
         End Function
 
     End Class
@@ -84,9 +105,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
             If commandID = 0 Then
                 commandID = System.Threading.Interlocked.Increment(mNextID)
             End If
-            Dim c As New Command With {.ProgID = progID, .Description = description, .CommandID = commandID}
-            mItems.Add(c)
-            Return c
+            Return Insert(New Command With {.ProgID = progID, .Description = description, .CommandID = commandID})
         End Function
 
     End Class
@@ -105,9 +124,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
         Inherits ItemList(Of ToolBar)
 
         Public Function Add(ByVal name As String, Optional ByVal builtIn As Boolean = False, Optional ByVal visible As Boolean = True) As ToolBar
-            Dim t As New ToolBar With {.Name = name, .BuiltIn = builtIn, .Visible = visible}
-            mItems.Add(t)
-            Return t
+            Return Insert(New ToolBar With {.Name = name, .BuiltIn = builtIn, .Visible = visible})
         End Function
 
     End Class
@@ -126,9 +143,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
 
         ''' <summary>Adds a button for the command before the 1-based Before, after After, or at the end.</summary>
         Public Function Add(ByVal commandID As Integer, Optional ByVal before As Object = Nothing, Optional ByVal after As Object = Nothing) As ToolBarButton
-            Dim b As New ToolBarButton With {.CommandID = commandID}
-            Insert(b, before, after)
-            Return b
+            Return Insert(New ToolBarButton With {.CommandID = commandID}, before, after)
         End Function
 
     End Class
@@ -145,9 +160,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
         Inherits ItemList(Of MenuBar)
 
         Public Function Add(ByVal name As String) As MenuBar
-            Dim m As New MenuBar With {.Name = name}
-            mItems.Add(m)
-            Return m
+            Return Insert(New MenuBar With {.Name = name})
         End Function
 
     End Class
@@ -192,9 +205,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
 
         ''' <summary>Adds an item before the 1-based Before, or at the end.</summary>
         Public Function Add(ByVal text As String, ByVal commandID As Integer, Optional ByVal level As Integer = 0, Optional ByVal flag As Integer = 0, Optional ByVal before As Object = Nothing) As MenuItem
-            Dim m As New MenuItem With {.Text = text, .CommandID = commandID, .Level = level, .Flag = flag}
-            Insert(m, before, Nothing)
-            Return m
+            Return Insert(New MenuItem With {.Text = text, .CommandID = commandID, .Level = level, .Flag = flag}, before)
         End Function
 
     End Class
@@ -215,9 +226,7 @@ Namespace Intergraph.GeoMedia.GeoMedia
 
         ''' <summary>Binds a key with modifier flags to a command.</summary>
         Public Function Add(ByVal commandID As Integer, ByVal modifier As Short, ByVal key As Integer) As Accelerator
-            Dim a As New Accelerator With {.CommandID = commandID, .Modifier = modifier, .Key = key}
-            mItems.Add(a)
-            Return a
+            Return Insert(New Accelerator With {.CommandID = commandID, .Modifier = modifier, .Key = key})
         End Function
 
     End Class

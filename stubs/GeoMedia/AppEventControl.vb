@@ -10,7 +10,7 @@ Namespace AxIntergraph.GeoMedia.GMEventControlLib
     Public Delegate Sub _DGMEventControlEvents_DblClickEventHandler(ByVal sender As Object, ByVal e As _DGMEventControlEvents_DblClickEvent)
 
     ''' <summary>Mouse event data: button (1 left, 2 right, 4 middle), shift state, window and world position, map view.</summary>
-    Partial Public Class _DGMEventControlEvents_MouseDownEvent
+    Partial Public MustInherit Class _DGMEventControlEvents_MouseEventBase
         Public button As Short
         Public shift As Short
         Public x As Integer
@@ -20,44 +20,34 @@ Namespace AxIntergraph.GeoMedia.GMEventControlLib
         Public worldZ As Double
         Public mapviewDispatch As Object
 
-        Public Sub New(ByVal mapviewDispatch As Object, ByVal button As Short, ByVal shift As Short, ByVal x As Integer, ByVal y As Integer, ByVal worldX As Double, ByVal worldY As Double, ByVal worldZ As Double)
+        Protected Sub New(ByVal mapviewDispatch As Object, ByVal button As Short, ByVal shift As Short, ByVal x As Integer, ByVal y As Integer, ByVal worldX As Double, ByVal worldY As Double, ByVal worldZ As Double)
             Me.mapviewDispatch = mapviewDispatch
             Me.button = button : Me.shift = shift : Me.x = x : Me.y = y
             Me.worldX = worldX : Me.worldY = worldY : Me.worldZ = worldZ
+        End Sub
+    End Class
+
+    Partial Public Class _DGMEventControlEvents_MouseDownEvent
+        Inherits _DGMEventControlEvents_MouseEventBase
+
+        Public Sub New(ByVal mapviewDispatch As Object, ByVal button As Short, ByVal shift As Short, ByVal x As Integer, ByVal y As Integer, ByVal worldX As Double, ByVal worldY As Double, ByVal worldZ As Double)
+            MyBase.New(mapviewDispatch, button, shift, x, y, worldX, worldY, worldZ)
         End Sub
     End Class
 
     Partial Public Class _DGMEventControlEvents_MouseUpEvent
-        Public button As Short
-        Public shift As Short
-        Public x As Integer
-        Public y As Integer
-        Public worldX As Double
-        Public worldY As Double
-        Public worldZ As Double
-        Public mapviewDispatch As Object
+        Inherits _DGMEventControlEvents_MouseEventBase
 
         Public Sub New(ByVal mapviewDispatch As Object, ByVal button As Short, ByVal shift As Short, ByVal x As Integer, ByVal y As Integer, ByVal worldX As Double, ByVal worldY As Double, ByVal worldZ As Double)
-            Me.mapviewDispatch = mapviewDispatch
-            Me.button = button : Me.shift = shift : Me.x = x : Me.y = y
-            Me.worldX = worldX : Me.worldY = worldY : Me.worldZ = worldZ
+            MyBase.New(mapviewDispatch, button, shift, x, y, worldX, worldY, worldZ)
         End Sub
     End Class
 
     Partial Public Class _DGMEventControlEvents_MouseMoveEvent
-        Public button As Short
-        Public shift As Short
-        Public x As Integer
-        Public y As Integer
-        Public worldX As Double
-        Public worldY As Double
-        Public worldZ As Double
-        Public mapviewDispatch As Object
+        Inherits _DGMEventControlEvents_MouseEventBase
 
         Public Sub New(ByVal mapviewDispatch As Object, ByVal button As Short, ByVal shift As Short, ByVal x As Integer, ByVal y As Integer, ByVal worldX As Double, ByVal worldY As Double, ByVal worldZ As Double)
-            Me.mapviewDispatch = mapviewDispatch
-            Me.button = button : Me.shift = shift : Me.x = x : Me.y = y
-            Me.worldX = worldX : Me.worldY = worldY : Me.worldZ = worldZ
+            MyBase.New(mapviewDispatch, button, shift, x, y, worldX, worldY, worldZ)
         End Sub
     End Class
 

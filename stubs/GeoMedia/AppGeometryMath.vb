@@ -43,12 +43,8 @@ Namespace Intergraph.GeoMedia.PBasic
             ElseIf TypeOf g Is ArcGeometry Then
                 list.Add(DirectCast(g, ArcGeometry).StartPoint)
                 list.Add(DirectCast(g, ArcGeometry).EndPoint)
-            ElseIf TypeOf g Is PolylineGeometry Then
-                For Each p As point In DirectCast(g, PolylineGeometry).Points
-                    list.Add(p)
-                Next
-            ElseIf TypeOf g Is PolygonGeometry Then
-                For Each p As point In DirectCast(g, PolygonGeometry).Points
+            ElseIf TypeOf g Is PointsGeometry Then
+                For Each p As point In DirectCast(g, PointsGeometry).Points
                     list.Add(p)
                 Next
             ElseIf TypeOf g Is RectangleGeometry Then
@@ -76,6 +72,12 @@ Namespace Intergraph.GeoMedia.PBasic
         End Function
 
         ''' <summary>The straight segments of a geometry; area rings are closed. Arcs count as their chord.</summary>
+        Public Function Segments(ByVal g As Object) As List(Of point())
+            Dim list As New List(Of point())
+            AddSegments(g, list)
+            Return list
+        End Function
+
         Private Sub AddSegments(ByVal g As Object, ByVal list As List(Of point()))
             If TypeOf g Is LineGeometry Then
                 list.Add({DirectCast(g, LineGeometry).Start, DirectCast(g, LineGeometry).End})
@@ -115,11 +117,13 @@ Namespace Intergraph.GeoMedia.PBasic
 
         ''' <summary>True when (x, y) lies inside the area (even-odd rule over all its rings).</summary>
         Public Function Contains(ByVal g As Object, ByVal x As Double, ByVal y As Double) As Boolean
-            If Not IsAreaType(g) Then Return False
-            Dim segs As New List(Of point())
-            AddSegments(g, segs)
+            Return IsAreaType(g) AndAlso InRings(Segments(g), x, y)
+        End Function
+
+        ''' <summary>Even-odd test of (x, y) against the rings' segments.</summary>
+        Public Function InRings(ByVal rings As List(Of point()), ByVal x As Double, ByVal y As Double) As Boolean
             Dim inside As Boolean = False
-            For Each s As point() In segs
+            For Each s As point() In rings
                 Dim a As point = s(0), b As point = s(1)
                 If (a.Y > y) <> (b.Y > y) Then
                     Dim xi As Double = a.X + (y - a.Y) * (b.X - a.X) / (b.Y - a.Y)
@@ -153,8 +157,7 @@ Namespace Intergraph.GeoMedia.PBasic
             End If
 
             ' Nearest point on a segment.
-            Dim segs As New List(Of point())
-            AddSegments(g, segs)
+            Dim segs As List(Of point()) = Segments(g)
             r.X = verts(best).X : r.Y = verts(best).Y : r.Z = verts(best).Z
             r.Distance = bestd
             r.IsVertex = True

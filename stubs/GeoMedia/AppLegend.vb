@@ -3,38 +3,13 @@
 ' the features of all entries.
 Namespace Intergraph.GeoMedia.PView
 
-    ''' <summary>The legends of a document (one per map view).</summary>
+    ''' <summary>The legends of a document (one per map view), by 1-based index or name.</summary>
     Partial Public Class Legends
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of Legend)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based index or name.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As Legend
-            Get
-                If TypeOf index Is String Then
-                    For Each l As Legend In mItems
-                        If String.Equals(l.Name, CStr(index), StringComparison.OrdinalIgnoreCase) Then Return l
-                    Next
-                    Throw New ArgumentException("Legend not found: " & CStr(index))
-                End If
-                Return mItems(CInt(index) - 1)
-            End Get
-        End Property
+        Inherits Global.Intergraph.GeoMedia.GeoMedia.NamedItemList(Of Legend)
 
         Public Sub Add(ByVal legend As Legend)
             mItems.Add(legend)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
 
     End Class
 
@@ -78,43 +53,11 @@ Namespace Intergraph.GeoMedia.PView
 
     ''' <summary>Legend entries: Item is 1-based (or by title), Append adds an entry.</summary>
     Partial Public Class _DGMLegendEntries
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of LegendEntry)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Object) As LegendEntry
-            Get
-                If TypeOf index Is String Then
-                    For Each e As LegendEntry In mItems
-                        If String.Equals(e.Title, CStr(index), StringComparison.OrdinalIgnoreCase) Then Return e
-                    Next
-                    Throw New ArgumentException("Legend entry not found: " & CStr(index))
-                End If
-                Return mItems(CInt(index) - 1)
-            End Get
-        End Property
+        Inherits Global.Intergraph.GeoMedia.GeoMedia.NamedItemList(Of LegendEntry)
 
         ''' <summary>Adds the entry at the end or before the 1-based index.</summary>
         Public Sub Append(ByVal entry As LegendEntry, Optional ByVal index As Object = Nothing)
-            If index Is Nothing OrElse TypeOf index Is System.Reflection.Missing Then
-                mItems.Add(entry)
-            Else
-                mItems.Insert(CInt(index) - 1, entry)
-            End If
-        End Sub
-
-        Public Sub Remove(ByVal index As Integer)
-            mItems.RemoveAt(index - 1)
-        End Sub
-
-        Public Sub Clear()
-            mItems.Clear()
+            Insert(entry, index)
         End Sub
 
         ''' <summary>These entries and, depth first, their display entries.</summary>
@@ -125,10 +68,6 @@ Namespace Intergraph.GeoMedia.PView
                 list.AddRange(e.DisplayEntries.AllEntries())
             Next
             Return list
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
         End Function
 
     End Class

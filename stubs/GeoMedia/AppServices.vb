@@ -4,13 +4,10 @@
 Imports System.Runtime.InteropServices
 Namespace Intergraph.GeoMedia.PClient
 
-    ''' <summary>
-    ''' Holds the geometries being digitized. AppendPoint adds a vertex to the last geometry,
-    ''' RemoveLastPoint takes it away, DynamicPoint moves a point geometry's marker.
-    ''' </summary>
-    Partial Public Class GeometryDigitizeService
+    ''' <summary>Base of the services that hold geometries for a map view.</summary>
+    Partial Public MustInherit Class GeometryServiceBase
 
-        Private ReadOnly mGeometries As New List(Of Object)
+        Protected ReadOnly mGeometries As New List(Of Object)
 
         Public Property MapView As Object
 
@@ -24,6 +21,19 @@ Namespace Intergraph.GeoMedia.PClient
         Public Function GetGeometry(ByVal index As Integer) As Object
             Return mGeometries(index - 1)
         End Function
+
+        Public Overridable Sub RemoveAllGeometries()
+            mGeometries.Clear()
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' Holds the geometries being digitized. AppendPoint adds a vertex to the last geometry,
+    ''' RemoveLastPoint takes it away, DynamicPoint moves a point geometry's marker.
+    ''' </summary>
+    Partial Public Class GeometryDigitizeService
+        Inherits GeometryServiceBase
 
         Public Sub AppendGeometry(ByVal geometry As Object, Optional ByVal style As Object = Nothing, Optional ByVal dynamicStyle As Object = Nothing, Optional ByVal dynamic As Object = Nothing)
             mGeometries.Add(geometry)
@@ -46,16 +56,11 @@ Namespace Intergraph.GeoMedia.PClient
             If pg IsNot Nothing Then pg.Origin = point
         End Sub
 
-        Public Sub RemoveAllGeometries()
-            mGeometries.Clear()
-        End Sub
-
         Private Function LastPoints() As Global.Intergraph.GeoMedia.PBasic.Points
             If mGeometries.Count = 0 Then Return Nothing
-            Dim g As Object = mGeometries(mGeometries.Count - 1)
-            If TypeOf g Is Global.Intergraph.GeoMedia.PBasic.PolylineGeometry Then Return DirectCast(g, Global.Intergraph.GeoMedia.PBasic.PolylineGeometry).Points
-            If TypeOf g Is Global.Intergraph.GeoMedia.PBasic.PolygonGeometry Then Return DirectCast(g, Global.Intergraph.GeoMedia.PBasic.PolygonGeometry).Points
-            Return Nothing
+            Dim g As Global.Intergraph.GeoMedia.PBasic.PointsGeometry = TryCast(mGeometries(mGeometries.Count - 1), Global.Intergraph.GeoMedia.PBasic.PointsGeometry)
+            If g Is Nothing Then Return Nothing
+            Return g.Points
         End Function
 
     End Class
@@ -68,22 +73,9 @@ Namespace Intergraph.GeoMedia.PClient
     ''' <summary>Holds the geometries drawn (with their styles) on a map view.</summary>
     <ProgId("GeoMedia.GeometryEditService")>
     Partial Public Class GeometryEditService
+        Inherits GeometryServiceBase
 
-        Private ReadOnly mGeometries As New List(Of Object)
         Private ReadOnly mStyles As New List(Of Object)
-
-        Public Property MapView As Object
-
-        Public ReadOnly Property GeometryCount As Integer
-            Get
-                Return mGeometries.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based.</summary>
-        Public Function GetGeometry(ByVal index As Integer) As Object
-            Return mGeometries(index - 1)
-        End Function
 
         ''' <summary>The style the geometry at the 1-based index was drawn with.</summary>
         Public Function GetStyle(ByVal index As Integer) As Object
@@ -109,8 +101,8 @@ Namespace Intergraph.GeoMedia.PClient
             mStyles.RemoveAt(i)
         End Sub
 
-        Public Sub RemoveAllGeometries()
-            mGeometries.Clear()
+        Public Overrides Sub RemoveAllGeometries()
+            MyBase.RemoveAllGeometries()
             mStyles.Clear()
         End Sub
 

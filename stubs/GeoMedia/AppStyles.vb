@@ -11,30 +11,11 @@ Namespace Intergraph.GeoMedia.PView
 
     ''' <summary>Style properties by name; a name not yet set is added (Value Nothing) when asked for.</summary>
     Partial Public Class StyleProperties
-        Implements IEnumerable
+        Inherits Global.Intergraph.GeoMedia.GeoMedia.NamedItemList(Of StyleProperty)
 
-        Private ReadOnly mItems As New List(Of StyleProperty)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>By name, or by 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal index As Object) As StyleProperty
-            Get
-                If TypeOf index Is String Then
-                    For Each p As StyleProperty In mItems
-                        If String.Equals(p.Name, CStr(index), StringComparison.OrdinalIgnoreCase) Then Return p
-                    Next
-                    Dim added As New StyleProperty With {.Name = CStr(index)}
-                    mItems.Add(added)
-                    Return added
-                End If
-                Return mItems(CInt(index) - 1)
-            End Get
-        End Property
+        Protected Overrides Function NotFound(ByVal name As String) As StyleProperty
+            Return Insert(New StyleProperty With {.Name = name})
+        End Function
 
         Friend Function Copy() As StyleProperties
             Dim c As New StyleProperties
@@ -42,10 +23,6 @@ Namespace Intergraph.GeoMedia.PView
                 c.mItems.Add(New StyleProperty With {.Name = p.Name, .Value = p.Value})
             Next
             Return c
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
         End Function
 
     End Class

@@ -1,35 +1,15 @@
 ' Stand-in for GeoMedia (Intergraph.GeoMedia.PDBPipe, ExecuteSQLExtension): union pipe, queries and ExecuteSQL.
 Imports System.Runtime.InteropServices
-Imports System.Collections
 
 Namespace Intergraph.GeoMedia.PDBPipe
 
-    ''' <summary>Recordsets given to a pipe.</summary>
+    ''' <summary>Recordsets given to a pipe (1-based).</summary>
     Partial Public Class GRecordsets
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of GDO.GRecordset)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>1-based.</summary>
-        Default Public ReadOnly Property Item(ByVal Index As Integer) As GDO.GRecordset
-            Get
-                Return mItems(Index - 1)
-            End Get
-        End Property
+        Inherits GeoMedia.ItemList(Of GDO.GRecordset)
 
         Public Sub Append(ByVal Recordset As GDO.GRecordset)
             mItems.Add(Recordset)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>
@@ -79,37 +59,13 @@ Namespace Intergraph.GeoMedia.PDBPipe
         Public Property Recordset As GRecordset
     End Class
 
+    ''' <summary>Queries by name or 1-based index.</summary>
     Partial Public Class Queries
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of Query)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>By name or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Query
-            Get
-                If TypeOf Index Is String Then
-                    For Each q As Query In mItems
-                        If String.Equals(q.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return q
-                    Next
-                    Throw New ArgumentException("No query named '" & CStr(Index) & "'.")
-                End If
-                Return mItems(CInt(Index) - 1)
-            End Get
-        End Property
+        Inherits GeoMedia.NamedItemList(Of Query)
 
         Public Sub Append(ByVal Query As Query)
             mItems.Add(Query)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>A folder of queries with sub-folders (the document's query folder holds "Features").</summary>
@@ -128,39 +84,13 @@ Namespace Intergraph.GeoMedia.PDBPipe
         End Function
     End Class
 
+    ''' <summary>Query folders by name or 1-based index.</summary>
     Partial Public Class QueryFolders
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of QueryFolder)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        ''' <summary>By name or 1-based index.</summary>
-        Default Public ReadOnly Property Item(ByVal Index As Object) As QueryFolder
-            Get
-                If TypeOf Index Is String Then
-                    For Each f As QueryFolder In mItems
-                        If String.Equals(f.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return f
-                    Next
-                    Throw New ArgumentException("No query folder named '" & CStr(Index) & "'.")
-                End If
-                Return mItems(CInt(Index) - 1)
-            End Get
-        End Property
+        Inherits GeoMedia.NamedItemList(Of QueryFolder)
 
         ''' <summary>Adds an empty folder with this name and returns it.</summary>
         Public Function Add(ByVal Name As String) As QueryFolder
-            Dim f As New QueryFolder With {.Name = Name}
-            mItems.Add(f)
-            Return f
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
+            Return Insert(New QueryFolder With {.Name = Name})
         End Function
     End Class
 

@@ -38,46 +38,16 @@ Namespace Intergraph.GeoMedia.PBasic
     ''' <summary>Ordered coordinates of a line or area; Item is 1-based. Add stores a copy.</summary>
     <ProgId("GeoMedia.Points")>
     Partial Public Class Points
-        Implements IEnumerable
-
-        Private ReadOnly mItems As New List(Of point)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As point
-            Get
-                If index < 1 OrElse index > mItems.Count Then Throw New ArgumentOutOfRangeException("index", "Invalid point index " & index & ".")
-                Return mItems(index - 1)
-            End Get
-        End Property
+        Inherits GeoMedia.ItemList(Of point)
 
         ''' <summary>Adds a copy of the point, at the end or before the 1-based index.</summary>
         Public Sub Add(ByVal point As point, Optional ByVal index As Object = Nothing)
-            Dim p As point = point.CopyPoint()
-            If index Is Nothing OrElse TypeOf index Is System.Reflection.Missing Then
-                mItems.Add(p)
-            Else
-                mItems.Insert(CInt(index) - 1, p)
-            End If
+            Insert(point.CopyPoint(), index)
         End Sub
-
-        Public Sub Remove(ByVal index As Integer)
-            If index < 1 OrElse index > mItems.Count Then Throw New ArgumentOutOfRangeException("index", "Invalid point index " & index & ".")
-            mItems.RemoveAt(index - 1)
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
-    ''' <summary>A point feature's geometry.</summary>
-    <ProgId("GeoMedia.PointGeometry")>
-    Partial Public Class PointGeometry
+    ''' <summary>Base of the geometries placed at an origin.</summary>
+    Partial Public MustInherit Class OriginGeometry
         Private ReadOnly mOrigin As New point
 
         ''' <summary>The live origin: setting its X/Y/Z changes the geometry. Assigning copies the coordinates.</summary>
@@ -89,6 +59,12 @@ Namespace Intergraph.GeoMedia.PBasic
                 mOrigin.SetFrom(value)
             End Set
         End Property
+    End Class
+
+    ''' <summary>A point feature's geometry.</summary>
+    <ProgId("GeoMedia.PointGeometry")>
+    Partial Public Class PointGeometry
+        Inherits OriginGeometry
 
         Public ReadOnly Property Type As String
             Get
@@ -99,17 +75,9 @@ Namespace Intergraph.GeoMedia.PBasic
 
     <ProgId("GeoMedia.OrientedPointGeometry")>
     Partial Public Class OrientedPointGeometry
-        Private ReadOnly mOrigin As New point
-        Private ReadOnly mOrientation As New Vector With {.I = 1}
+        Inherits OriginGeometry
 
-        Public Property Origin As point
-            Get
-                Return mOrigin
-            End Get
-            Set(ByVal value As point)
-                mOrigin.SetFrom(value)
-            End Set
-        End Property
+        Private ReadOnly mOrientation As New Vector With {.I = 1}
 
         Public Property Orientation As Vector
             Get
@@ -129,16 +97,7 @@ Namespace Intergraph.GeoMedia.PBasic
 
     <ProgId("GeoMedia.TextPointGeometry")>
     Partial Public Class TextPointGeometry
-        Private ReadOnly mOrigin As New point
-
-        Public Property Origin As point
-            Get
-                Return mOrigin
-            End Get
-            Set(ByVal value As point)
-                mOrigin.SetFrom(value)
-            End Set
-        End Property
+        Inherits OriginGeometry
 
         Public Property Text As String = ""
         Public Property Rotation As Double
@@ -180,15 +139,14 @@ Namespace Intergraph.GeoMedia.PBasic
         End Property
     End Class
 
+    ''' <summary>Base of the geometries made of a list of coordinates.</summary>
+    Partial Public MustInherit Class PointsGeometry
+        Public ReadOnly Property Points As New Points
+    End Class
+
     <ProgId("GeoMedia.PolylineGeometry")>
     Partial Public Class PolylineGeometry
-        Private ReadOnly mPoints As New Points
-
-        Public ReadOnly Property Points As Points
-            Get
-                Return mPoints
-            End Get
-        End Property
+        Inherits PointsGeometry
 
         Public ReadOnly Property Type As String
             Get
@@ -199,13 +157,7 @@ Namespace Intergraph.GeoMedia.PBasic
 
     <ProgId("GeoMedia.PolygonGeometry")>
     Partial Public Class PolygonGeometry
-        Private ReadOnly mPoints As New Points
-
-        Public ReadOnly Property Points As Points
-            Get
-                Return mPoints
-            End Get
-        End Property
+        Inherits PointsGeometry
 
         Public ReadOnly Property Type As String
             Get
@@ -214,19 +166,10 @@ Namespace Intergraph.GeoMedia.PBasic
         End Property
     End Class
 
+    ''' <summary>Origin is the lower left corner (before rotation).</summary>
     <ProgId("GeoMedia.RectangleGeometry")>
     Partial Public Class RectangleGeometry
-        Private ReadOnly mOrigin As New point
-
-        ''' <summary>The lower left corner (before rotation).</summary>
-        Public Property Origin As point
-            Get
-                Return mOrigin
-            End Get
-            Set(ByVal value As point)
-                mOrigin.SetFrom(value)
-            End Set
-        End Property
+        Inherits OriginGeometry
 
         Public Property Width As Double
         Public Property Height As Double
@@ -273,38 +216,12 @@ Namespace Intergraph.GeoMedia.PBasic
 
     ''' <summary>Shared base of the geometry containers (1-based Item, Add, Count).</summary>
     Partial Public MustInherit Class GeometryList
-        Implements IEnumerable
+        Inherits GeoMedia.ItemList(Of Object)
 
-        Private ReadOnly mItems As New List(Of Object)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Object
-            Get
-                If index < 1 OrElse index > mItems.Count Then Throw New ArgumentOutOfRangeException("index", "Invalid geometry index " & index & ".")
-                Return mItems(index - 1)
-            End Get
-        End Property
-
+        ''' <summary>Adds the geometry at the end or before the 1-based index.</summary>
         Public Sub Add(ByVal geometry As Object, Optional ByVal index As Object = Nothing)
-            If index Is Nothing OrElse TypeOf index Is System.Reflection.Missing Then
-                mItems.Add(geometry)
-            Else
-                mItems.Insert(CInt(index) - 1, geometry)
-            End If
+            Insert(geometry, index)
         End Sub
-
-        Public Sub Remove(ByVal index As Integer)
-            mItems.RemoveAt(index - 1)
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     <ProgId("GeoMedia.CompositePolylineGeometry")>

@@ -1,6 +1,5 @@
 ' Stand-in for GeoMedia (Intergraph.GeoMedia.PClient): connections, database, pipes and services on SQLite.
 Imports System.Runtime.InteropServices
-Imports System.Collections
 Imports System.Data
 Imports Mono.Data.Sqlite
 
@@ -84,29 +83,11 @@ Namespace Intergraph.GeoMedia.PClient
 
     ''' <summary>The document's connections: Item by name (Nothing when missing) or by 1-based index.</summary>
     Partial Public Class Connections
-        Implements IEnumerable
+        Inherits GeoMedia.NamedItemList(Of Connection)
 
-        Private ReadOnly mItems As New List(Of Connection)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Connection
-            Get
-                If TypeOf Index Is String Then
-                    For Each c As Connection In mItems
-                        If String.Equals(c.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return c
-                    Next
-                    Return Nothing
-                End If
-                Dim n As Integer = CInt(Index)
-                If n < 1 OrElse n > mItems.Count Then Throw New ArgumentOutOfRangeException("Index", "Invalid connection index " & n & ".")
-                Return mItems(n - 1)
-            End Get
-        End Property
+        Protected Overrides Function NotFound(ByVal name As String) As Connection
+            Return Nothing
+        End Function
 
         Public Sub Add(ByVal Connection As Connection)
             mItems.Add(Connection)
@@ -116,14 +97,10 @@ Namespace Intergraph.GeoMedia.PClient
             mItems.Add(Connection)
         End Sub
 
-        Public Sub Remove(ByVal Index As Object)
+        Public Shadows Sub Remove(ByVal Index As Object)
             Dim c As Connection = Item(Index)
             If c IsNot Nothing Then mItems.Remove(c)
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>The SQLite database behind a connection: recordsets from SQL, transactions, extensions.</summary>
@@ -445,7 +422,7 @@ Namespace Intergraph.GeoMedia.PClient
         End Function
 
         Private Shared Function Intersects(ByVal a As Object, ByVal b As Object) As Boolean
-            Dim segA As List(Of PBasic.point()) = Segments(a), segB As List(Of PBasic.point()) = Segments(b)
+            Dim segA As List(Of PBasic.point()) = PBasic.GeometryMath.Segments(a), segB As List(Of PBasic.point()) = PBasic.GeometryMath.Segments(b)
             For Each v As PBasic.point In Vertices(a)
                 If Touching(b, segB, v) Then Return True
             Next
@@ -462,16 +439,16 @@ Namespace Intergraph.GeoMedia.PClient
 
         ''' <summary>All of inner lies in the area outer (strict: none of it on outer's boundary).</summary>
         Private Shared Function Within(ByVal inner As Object, ByVal outer As Object, ByVal strict As Boolean) As Boolean
-            If Not IsArea(outer) Then Return False
-            Dim segOuter As List(Of PBasic.point()) = Segments(outer)
+            If Not PBasic.GeometryMath.IsAreaType(outer) Then Return False
+            Dim segOuter As List(Of PBasic.point()) = PBasic.GeometryMath.Segments(outer)
             Dim verts As List(Of PBasic.point) = Vertices(inner)
             If verts.Count = 0 Then Return False
             For Each v As PBasic.point In verts
                 Dim onEdge As Boolean = OnSegments(segOuter, v)
                 If strict AndAlso onEdge Then Return False
-                If Not onEdge AndAlso Not InArea(segOuter, v) Then Return False
+                If Not onEdge AndAlso Not PBasic.GeometryMath.InRings(segOuter, v.X, v.Y) Then Return False
             Next
-            For Each s As PBasic.point() In Segments(inner)
+            For Each s As PBasic.point() In PBasic.GeometryMath.Segments(inner)
                 For Each t As PBasic.point() In segOuter
                     If SegmentsMeet(s, t, Not strict) Then Return False
                 Next
@@ -480,7 +457,7 @@ Namespace Intergraph.GeoMedia.PClient
         End Function
 
         Private Shared Function Touching(ByVal g As Object, ByVal segs As List(Of PBasic.point()), ByVal v As PBasic.point) As Boolean
-            If IsArea(g) AndAlso InArea(segs, v) Then Return True
+            If PBasic.GeometryMath.IsAreaType(g) AndAlso PBasic.GeometryMath.InRings(segs, v.X, v.Y) Then Return True
             If OnSegments(segs, v) Then Return True
             For Each w As PBasic.point In Vertices(g)
                 If Math.Abs(w.X - v.X) <= Eps AndAlso Math.Abs(w.Y - v.Y) <= Eps Then Return True
@@ -488,14 +465,9 @@ Namespace Intergraph.GeoMedia.PClient
             Return False
         End Function
 
-        Private Shared Function IsArea(ByVal g As Object) As Boolean
-            Return TypeOf g Is PBasic.PolygonGeometry OrElse TypeOf g Is PBasic.RectangleGeometry OrElse
-                TypeOf g Is PBasic.BoundaryGeometry OrElse TypeOf g Is PBasic.CompositePolygonGeometry
-        End Function
-
         Private Shared Function Vertices(ByVal g As Object) As List(Of PBasic.point)
             Dim list As New List(Of PBasic.point)
-            For Each s As PBasic.point() In Segments(g)
+            For Each s As PBasic.point() In PBasic.GeometryMath.Segments(g)
                 list.Add(s(0))
                 list.Add(s(1))
             Next
@@ -505,70 +477,6 @@ Namespace Intergraph.GeoMedia.PClient
             If TypeOf g Is PBasic.TextPointGeometry Then list.Add(DirectCast(g, PBasic.TextPointGeometry).Origin)
             If TypeOf g Is PBasic.PolylineGeometry AndAlso DirectCast(g, PBasic.PolylineGeometry).Points.Count = 1 Then list.Add(DirectCast(g, PBasic.PolylineGeometry).Points(1))
             Return list
-        End Function
-
-        ''' <summary>The straight segments of a geometry; area rings are closed.</summary>
-        Private Shared Function Segments(ByVal g As Object) As List(Of PBasic.point())
-            Dim list As New List(Of PBasic.point())
-            AddSegments(g, list)
-            Return list
-        End Function
-
-        Private Shared Sub AddSegments(ByVal g As Object, ByVal list As List(Of PBasic.point()))
-            If TypeOf g Is PBasic.LineGeometry Then
-                list.Add({DirectCast(g, PBasic.LineGeometry).Start, DirectCast(g, PBasic.LineGeometry).End})
-            ElseIf TypeOf g Is PBasic.ArcGeometry Then
-                list.Add({DirectCast(g, PBasic.ArcGeometry).StartPoint, DirectCast(g, PBasic.ArcGeometry).EndPoint})
-            ElseIf TypeOf g Is PBasic.PolylineGeometry Then
-                AddChain(ToList(DirectCast(g, PBasic.PolylineGeometry).Points), False, list)
-            ElseIf TypeOf g Is PBasic.PolygonGeometry Then
-                AddChain(ToList(DirectCast(g, PBasic.PolygonGeometry).Points), True, list)
-            ElseIf TypeOf g Is PBasic.RectangleGeometry Then
-                Dim r As PBasic.RectangleGeometry = DirectCast(g, PBasic.RectangleGeometry)
-                Dim c As Double = Math.Cos(r.Rotation), s As Double = Math.Sin(r.Rotation)
-                Dim corners As New List(Of PBasic.point)
-                For Each wh As Double() In {New Double() {0, 0}, New Double() {r.Width, 0}, New Double() {r.Width, r.Height}, New Double() {0, r.Height}}
-                    corners.Add(New PBasic.point With {.X = r.Origin.X + wh(0) * c - wh(1) * s, .Y = r.Origin.Y + wh(0) * s + wh(1) * c, .Z = r.Origin.Z})
-                Next
-                AddChain(corners, True, list)
-            ElseIf TypeOf g Is PBasic.BoundaryGeometry Then
-                AddSegments(DirectCast(g, PBasic.BoundaryGeometry).Exterior, list)
-                For Each h As Object In DirectCast(g, PBasic.BoundaryGeometry).Holes
-                    AddSegments(h, list)
-                Next
-            ElseIf TypeOf g Is PBasic.GeometryList Then
-                For Each part As Object In DirectCast(g, PBasic.GeometryList)
-                    AddSegments(part, list)
-                Next
-            End If
-        End Sub
-
-        Private Shared Function ToList(ByVal pts As PBasic.Points) As List(Of PBasic.point)
-            Dim list As New List(Of PBasic.point)
-            For Each p As PBasic.point In pts
-                list.Add(p)
-            Next
-            Return list
-        End Function
-
-        Private Shared Sub AddChain(ByVal pts As List(Of PBasic.point), ByVal closed As Boolean, ByVal list As List(Of PBasic.point()))
-            For i As Integer = 0 To pts.Count - 2
-                list.Add({pts(i), pts(i + 1)})
-            Next
-            If closed AndAlso pts.Count > 2 Then list.Add({pts(pts.Count - 1), pts(0)})
-        End Sub
-
-        ''' <summary>Even-odd test of (v.X, v.Y) against the rings.</summary>
-        Private Shared Function InArea(ByVal rings As List(Of PBasic.point()), ByVal v As PBasic.point) As Boolean
-            Dim inside As Boolean = False
-            For Each s As PBasic.point() In rings
-                Dim a As PBasic.point = s(0), b As PBasic.point = s(1)
-                If (a.Y > v.Y) <> (b.Y > v.Y) Then
-                    Dim xi As Double = a.X + (v.Y - a.Y) * (b.X - a.X) / (b.Y - a.Y)
-                    If v.X < xi Then inside = Not inside
-                End If
-            Next
-            Return inside
         End Function
 
         Private Shared Function OnSegments(ByVal segs As List(Of PBasic.point()), ByVal v As PBasic.point) As Boolean

@@ -6,7 +6,7 @@ Public Class GeometryTests
     Public Sub HelpersOnAStoredPolylineAndItsRecordsets()
         Dim h As New Host
         h.Sql("INSERT INTO GNIS_Trase (ID, Geometry) VALUES (7, 'POLYLINE(0 0 0, 3 4 0, 3.005 4 0, 3 10 0)')")
-        Dim rs = Open(h, "GNIS_Trase"), opened = rs
+        Dim rs = h.Open("GNIS_Trase"), opened = rs
         Assert.True(GeoMediaExtensionsNIS.HasField(rs, "geometry"))
         Assert.Equal("PolylineGeometry", GeoMediaExtensionsNIS.GeometryType(rs))
         Dim stored As Object = Nothing
@@ -21,7 +21,7 @@ Public Class GeometryTests
         Assert.Equal((0.0, 0.0, 3.0, 10.0), (x1, y1, x2, y2))
 
         ' All three recordset kinds: data or none, closed and released.
-        Dim pipeRs As PDBPipe.GRecordset = Open(h, "GNIS_Trase"), gdoRs As GDO.GRecordset = Open(h, "GNIS_Skare")
+        Dim pipeRs As PDBPipe.GRecordset = h.Open("GNIS_Trase"), gdoRs As GDO.GRecordset = h.Open("GNIS_Skare")
         Assert.Equal((True, True, False), (GeoMediaExtensionsNIS.HasData(rs), GeoMediaExtensionsNIS.HasData(pipeRs), GeoMediaExtensionsNIS.HasData(gdoRs)))
         Dim pipeOpened = pipeRs
         GeoMediaExtensionsNIS.CloseAndRelease(rs)
@@ -43,15 +43,8 @@ Public Class GeometryTests
         Assert.False(GeoMediaExtensionsNIS.HasData(rs))
         GeoMediaExtensionsNIS.CloseAndRelease(rs)
         Dim h As New Host
-        Assert.False(GeoMediaExtensionsNIS.HasField(Open(h, "GNIS_Trase"), "Navn"))
+        Assert.False(GeoMediaExtensionsNIS.HasField(h.Open("GNIS_Trase"), "Navn"))
     End Sub
-
-    Private Shared Function Open(h As Host, table As String) As PClient.GRecordset
-        Dim pipe As PClient.OriginatingPipe = Nothing
-        h.Connection.CreateOriginatingPipe(pipe)
-        pipe.Table = table
-        Return pipe.OutputRecordset
-    End Function
 
     Private Shared Function Line(ParamArray xy() As Double) As PBasic.PolylineGeometry
         Dim g As New PBasic.PolylineGeometry

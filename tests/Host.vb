@@ -35,12 +35,17 @@ Public Class Host
         End Using
     End Function
 
-    ''' <summary>Shows a feature table of the database in the map view's legend.</summary>
-    Public Function ShowInLegend(table As String) As PView.LegendEntry
+    ''' <summary>A table of the database as a recordset through an originating pipe.</summary>
+    Public Function Open(table As String) As PClient.GRecordset
         Dim pipe As PClient.OriginatingPipe = Nothing
         Connection.CreateOriginatingPipe(pipe)
         pipe.Table = table
-        Dim entry As New PView.LegendEntry(pipe.OutputRecordset, table)
+        Return pipe.OutputRecordset
+    End Function
+
+    ''' <summary>Shows a feature table of the database in the map view's legend.</summary>
+    Public Function ShowInLegend(table As String) As PView.LegendEntry
+        Dim entry As New PView.LegendEntry(Open(table), table)
         App.ActiveWindow.MapView.Legend.LegendEntries.Append(entry)
         Return entry
     End Function

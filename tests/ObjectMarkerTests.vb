@@ -11,7 +11,7 @@ Public Class ObjectMarkerTests
             Assert.Equal(1, m.MarkId(h.Connection, "GNIS_Knutepunkt", 2))
             Assert.Equal(300.0, CType(marks.GetGeometry(1), PBasic.PointGeometry).Origin.X)
             ' The current record is marked on top, and blinked.
-            Dim rs = Open(h, "GNIS_Knutepunkt")
+            Dim rs = h.Open("GNIS_Knutepunkt")
             m.RS_MarkCurrent(rs)
             m.RS_BlinkCurrent(rs)
             Assert.Equal("300 100 100", Xs(marks))
@@ -20,11 +20,11 @@ Public Class ObjectMarkerTests
             Assert.Equal("12 av 50 er merket.", h.App.GetStatusBar())
             Assert.Equal(5, marks.GeometryCount)
             ' A recordset replaces the marks and comes into view, 50 units around its range.
-            m.MarkRecordset(Open(h, "GNIS_Knutepunkt"), 2, False, True)
+            m.MarkRecordset(h.Open("GNIS_Knutepunkt"), 2, False, True)
             Assert.Equal("100 300", Xs(marks))
             Assert.Equal("50 150 350 450", ViewRange(h))
             Dim xmin = Double.MaxValue, ymin = Double.MaxValue, xmax = Double.MinValue, ymax = Double.MinValue
-            m.GetRecordsetsRange(New List(Of PClient.GRecordset) From {Open(h, "GNIS_Knutepunkt")}, xmin, ymin, xmax, ymax)
+            m.GetRecordsetsRange(New List(Of PClient.GRecordset) From {h.Open("GNIS_Knutepunkt")}, xmin, ymin, xmax, ymax)
             Assert.Equal((100.0, 200.0, 300.0, 400.0), (xmin, ymin, xmax, ymax))
             Assert.Equal("", ui.Message)
         End Using
@@ -85,7 +85,7 @@ Public Class ObjectMarkerTests
         m.SetCancelMark(True)
         Using ui As New UiHelper
             ui.OnForm("Merking avbrutt.", Sub(f) f.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes").PerformClick())
-            Assert.Equal(-1, m.RS_MarkAll_CountDown(Open(h, "GNIS_Knutepunkt"), 0, 1))
+            Assert.Equal(-1, m.RS_MarkAll_CountDown(h.Open("GNIS_Knutepunkt"), 0, 1))
         End Using
         Assert.Equal(0, marks.GeometryCount)
         Assert.Equal("Merking avbrutt. Allerede foretatte markeringer fjernet.", h.App.GetStatusBar())
@@ -119,13 +119,6 @@ Public Class ObjectMarkerTests
         Dim xmin, ymin, zmin, xmax, ymax, zmax As Double
         h.App.ActiveWindow.MapView.GetRange(xmin, ymin, zmin, xmax, ymax, zmax)
         Return $"{xmin} {ymin} {xmax} {ymax}"
-    End Function
-
-    Private Shared Function Open(h As Host, table As String) As PClient.GRecordset
-        Dim pipe As PClient.OriginatingPipe = Nothing
-        h.Connection.CreateOriginatingPipe(pipe)
-        pipe.Table = table
-        Return pipe.OutputRecordset
     End Function
 
     Private Shared Function Point(x As Double, y As Double) As PBasic.PointGeometry

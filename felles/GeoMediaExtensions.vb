@@ -99,25 +99,6 @@ Namespace Gardeto.WinMap.Felles
             Return window.MapView
         End Function
 
-        ''' <summary>
-        ''' True when the recordset exists and holds at least one record.
-        ''' </summary>
-        <Extension()>
-        Public Function HasData(ByVal rs As PClient.GRecordset) As Boolean
-            Return Not (rs Is Nothing OrElse (rs.EOF And rs.BOF))
-        End Function
-
-        ''' <summary>
-        ''' True when the recordset has a field of this name, in any case.
-        ''' </summary>
-        <Extension()>
-        Public Function HasField(ByVal rs As PClient.GRecordset, ByVal fieldname As String) As Boolean
-            For Each field As PClient.GField In rs.GFields
-                If String.Compare(field.Name, fieldname, True) = 0 Then Return True
-            Next
-            Return False
-        End Function
-
     End Module
 
 End Namespace

@@ -142,7 +142,7 @@ Namespace Gardeto.WinMap.Felles
             Dim xmax As Double = Double.MinValue, ymax As Double = Double.MinValue
             Dim objGeometry As Object = Nothing
 
-            If GeoMediaExtensions.HasData(rs) Then
+            If rs IsNot Nothing AndAlso Not (rs.EOF And rs.BOF) Then
                 rs.MoveFirst()
                 While Not rs.EOF
                     GeoMediaExtensions.GetGeometryObject(rs, objGeometry)

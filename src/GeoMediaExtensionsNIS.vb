@@ -374,6 +374,7 @@ Public Module GeoMediaExtensionsNIS
     ''' <summary>
     ''' Returns True or False depending on whether a recordset contains any data.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function HasData(ByVal rs As PClient.GRecordset) As Boolean
         ' An empty recordset is at EOF and BOF at the same time; a recordset with rows is not.
         ' And binds tighter than OrElse, so a Nothing recordset returns False before EOF is
@@ -444,6 +445,7 @@ Public Module GeoMediaExtensionsNIS
     ''' <summary>
     ''' Checks for the presence of a field in the given recordset.
     ''' </summary>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function HasField(ByVal rs As PClient.GRecordset, ByVal fieldname As String) As Boolean
         Dim objGFields As PClient.GFields, objField As PClient.GField
         Dim has As Boolean = False

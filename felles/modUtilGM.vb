@@ -21,7 +21,7 @@ Namespace Gardeto.WinMap.Felles
         ''' Same as NOCreateObject; kept for the callers that name the COM variant.
         ''' </summary>
         Public Function NOCreateComObject(ByVal progid As String) As Object
-            Return CreateObject(progid)
+            Return NOCreateObject(progid)
         End Function
 
         ''' <summary>

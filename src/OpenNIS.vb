@@ -1380,7 +1380,6 @@ ErrHandler:
                 motRS.MoveFirst()
             ElseIf Not geoo Is Nothing Then
                 motRS = geoo.Recordset
-                motRS.Move(0, geoo.Bookmark)
             End If
 
             modUtilGM.NOReleaseComObject(rso)

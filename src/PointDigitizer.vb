@@ -163,10 +163,13 @@ Public Class PointDigitizer
         End If
         If _pan Is Nothing Then
             _pan = New PanWrap
+            _pan.MapView = GeoMediaExtensionsNIS.GetMapView
         End If
+        Dim windowX, windowY As Double
+        GeoMediaExtensionsNIS.GetMapView.WorldToWindow(pt.X, pt.Y, pt.Z, windowX, windowY)
         ' CInt rounds to the nearest even integer, so 12.5 pans as 12 and 13.5 as 14. Values
         ' outside the Int32 range throw OverflowException.
-        _pan.AutoPan(CInt(pt.X), CInt(pt.Y))
+        _pan.AutoPan(CInt(windowX), CInt(windowY))
         ' Auto-pan runs even when no marker geometry exists. The marker is moved only while
         ' the service holds one.
         If _digservice Is Nothing OrElse _digservice.GeometryCount <= 0 Then Return

@@ -175,9 +175,14 @@ Public Class PolylineDigitizer
 
     Public Sub RubberBand(ByVal pt As DGMPBasic.point)
         If pt Is Nothing Then Exit Sub
-        If _pan Is Nothing Then _pan = New PanWrap
+        If _pan Is Nothing Then
+            _pan = New PanWrap
+            _pan.MapView = _mapview
+        End If
+        Dim windowX, windowY As Double
+        _mapview.WorldToWindow(pt.X, pt.Y, pt.Z, windowX, windowY)
         ' CInt rounds to the nearest whole number, so AutoPan gets whole coordinates only.
-        _pan.AutoPan(CInt(pt.X), CInt(pt.Y))
+        _pan.AutoPan(CInt(windowX), CInt(windowY))
         ' DynamicPoint is called only once a geometry exists, because until then there is nothing
         ' to stretch.
         If (Not _digservice Is Nothing) AndAlso (_digservice.GeometryCount > 0) Then

@@ -260,11 +260,16 @@ Public Class TraceDigitizer
 
     Public Sub RubberBand(ByVal pt As point)
         If pt Is Nothing Then Exit Sub
-        If _pan Is Nothing Then _pan = New PanWrap()
+        If _pan Is Nothing Then
+            _pan = New PanWrap()
+            _pan.MapView = GeoMediaExtensionsNIS.GetMapView()
+        End If
+        Dim windowX, windowY As Double
+        GeoMediaExtensionsNIS.GetMapView().WorldToWindow(pt.X, pt.Y, pt.Z, windowX, windowY)
 
-        ' CInt rounds world coordinates to whole numbers, with halves going to the even
+        ' CInt rounds window coordinates to whole numbers, with halves going to the even
         ' number, so 10.5 becomes 10 and 11.5 becomes 12.
-        _pan.AutoPan(CInt(pt.X), CInt(pt.Y))
+        _pan.AutoPan(CInt(windowX), CInt(windowY))
 
         ' DynamicPoint needs a geometry, which exists only after StartDigitize.
         If Not _digservice Is Nothing AndAlso _digservice.GeometryCount > 0 Then

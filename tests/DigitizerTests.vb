@@ -14,6 +14,12 @@ Public Class DigitizerTests
             AddHandler pd.KeyUp, Sub(k) keys.Add(k)
             AddHandler pd.Cancel, Sub() cancels += 1
             ec.RaiseMouseMove(150, 150)
+            Assert.Equal("0 0 800 600", Range(ec))
+            ' Into the left edge zone (window x 20) the view pans left, into the top one (window y 10) up.
+            ec.RaiseMouseMove(20, 300)
+            Assert.Equal("-80 0 720 600", Range(ec))
+            ec.RaiseMouseMove(400, 590)
+            Assert.Equal("-80 60 720 660", Range(ec))
             ec.RaiseMouseUp(101, 102)
             ec.RaiseMouseUp(200, 300)
             ec.RaiseMouseUp(101, 102, button:=2)
@@ -66,6 +72,8 @@ Public Class DigitizerTests
             ec.RaiseMouseDown(60, 60, button:=2)
             pd.EndDigitizeLine(True, False)
             Assert.Equal("10 10, 50 10", Text(pd.Polyline))
+            ' The move to 50,10 (window 50,590) lay in the left and bottom edge zones.
+            Assert.Equal("-80 -60 720 540", Range(ec))
             Assert.Equal("", ui.Message)
         End Using
         Assert.Equal({65}, keys)
@@ -74,17 +82,21 @@ Public Class DigitizerTests
 
     <Fact>
     Public Sub TraceDigitizerRunsFromOneNetworkPointToAnother()
-        Dim ec As AxEventControl = MapWithTwoPoints()
+        Dim ec As AxEventControl = MapWithTwoPoints(", (3, 'C', 'POINT(103 100 0)')")
         Dim result As String = ""
         Using ui As New UiHelper, td As New TraceDigitizer(ec)
             td.StartFeatureClass = "GNIS_Knutepunkt" : td.StartIDField = "ID"
             td.EndFeatureClass = "GNIS_Knutepunkt" : td.EndIDField = "ID"
             AddHandler td.Finished, Sub(line, fromId, toId) result = Text(line) & " from " & fromId & " to " & toId
             ec.RaiseMouseUp(299, 102)
+            ' Into the right edge zone: the view pans right.
+            ec.RaiseMouseMove(790, 200)
+            Assert.Equal("80 0 880 600", Range(ec))
             ec.RaiseMouseMove(200, 200)
             ec.RaiseMouseUp(200, 200)
             ec.RaiseMouseUp(250, 250)
-            ' The right button takes back the last point.
+            ' The right button takes back the last point. Points 1 and 3 are both within the
+            ' tolerance of the last click; 1 is nearer.
             ec.RaiseMouseDown(250, 250, button:=2)
             ec.RaiseMouseUp(101, 99)
             Assert.Equal("", ui.Message)
@@ -119,12 +131,19 @@ Public Class DigitizerTests
         Assert.Equal(1, cancels)
     End Sub
 
-    ''' <summary>The host with network points 1 (100,100) and 2 (300,100) shown in the map; the event control of its map view.</summary>
-    Private Shared Function MapWithTwoPoints() As AxEventControl
+    ''' <summary>The host with network points 1 (100,100), 2 (300,100) and morePoints shown in the map; the event control of its map view.</summary>
+    Private Shared Function MapWithTwoPoints(Optional morePoints As String = "") As AxEventControl
         Dim h As New Host
-        h.Sql("INSERT INTO GNIS_Knutepunkt (ID, Navn, Geometry) VALUES (1, 'A', 'POINT(100 100 0)'), (2, 'B', 'POINT(300 100 0)')")
+        h.Sql("INSERT INTO GNIS_Knutepunkt (ID, Navn, Geometry) VALUES (1, 'A', 'POINT(100 100 0)'), (2, 'B', 'POINT(300 100 0)')" & morePoints)
         h.ShowInLegend("GNIS_Knutepunkt")
         Return New AxEventControl(h.App.ActiveWindow.MapView)
+    End Function
+
+    ''' <summary>The world range the map view shows: "xmin ymin xmax ymax".</summary>
+    Private Shared Function Range(ec As AxEventControl) As String
+        Dim xmin, ymin, zmin, xmax, ymax, zmax As Double
+        ec.MapView.GetRange(xmin, ymin, zmin, xmax, ymax, zmax)
+        Return String.Join(" ", xmin, ymin, xmax, ymax)
     End Function
 
     Private Shared Sub Click(ec As AxEventControl, x As Double, y As Double)

@@ -156,9 +156,10 @@ Public Class OpenNISTests
         h.ShowInLegend("GNIS_Knutepunkt")
         Dim highlighted = GeoMediaExtensionsNIS.GetMapView().HighlightedObjects
 
-        Assert.Equal(2, OpenNIS.LocateFeatures(100, 100).Count)
-        Assert.Equal({100.0, 101.0}, highlighted.Cast(Of PView.GeometryObject).Select(Function(o) CType(o.Geometry, PBasic.PointGeometry).Origin.X))
-        ' Each found recordset stands on its feature.
+        ' Each found recordset stands on its own feature, nearest first.
+        Assert.Equal({"C", "B"}, OpenNIS.LocateFeatures(100.8, 100).Select(Function(rs) rs.GetString("Navn")))
+        Assert.Equal({101.0, 100.0}, highlighted.Cast(Of PView.GeometryObject).Select(Function(o) CType(o.Geometry, PBasic.PointGeometry).Origin.X))
+        Assert.Equal("B", OpenNIS.LocateSingleFeature(100.2, 100, False, {"GNIS_Knutepunkt"}).GetString("Navn"))
         Assert.Equal("C", OpenNIS.LocateFeatures(103.5, 100, {"GNIS_Knutepunkt"}).Single().GetString("Navn"))
         ' Features of other classes are left out of the list but still highlighted.
         Assert.Empty(OpenNIS.LocateFeatures(100, 100, {"GNIS_Skare"}))

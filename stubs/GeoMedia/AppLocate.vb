@@ -23,7 +23,8 @@ Namespace Intergraph.GeoMedia.PBasic
         ''' <summary>
         ''' Fills locatedObjects with a GeometryObject for each feature of the view's legend
         ''' entries (locatable, display entries included) whose geometry lies within the
-        ''' tolerance of the point, nearest first, at most MaxNumOfObjects (0: all).
+        ''' tolerance of the point, nearest first, at most MaxNumOfObjects (0: all). Each object has
+        ''' a recordset of its own, standing on its feature.
         ''' </summary>
         Public Sub Locate(ByVal pointGeometry As Object, ByVal mapView As Object, ByVal locatedObjects As Global.Intergraph.GeoMedia.PView.LocatedObjectsCollection)
             Dim view As Global.Intergraph.GeoMedia.MapviewLib.GMMapView = DirectCast(mapView, Global.Intergraph.GeoMedia.MapviewLib.GMMapView)
@@ -43,7 +44,7 @@ Namespace Intergraph.GeoMedia.PBasic
                         Dim d As Double = GeometryMath.Distance(f.Geometry, x, y)
                         If d <= tolerance Then
                             Dim obj As New Global.Intergraph.GeoMedia.PView.GeometryObject With {
-                                .Recordset = entry.InputRecordset, .Bookmark = f.Bookmark, .Geometry = f.Geometry,
+                                .Recordset = DirectCast(entry.InputRecordset, Global.Intergraph.GeoMedia.GDO.GRecordset).CopyAt(f.Bookmark), .Bookmark = f.Bookmark, .Geometry = f.Geometry,
                                 .GeometryFieldName = f.GeometryFieldName, .LegendEntry = entry}
                             found.Add(New KeyValuePair(Of Double, Global.Intergraph.GeoMedia.PView.GeometryObject)(d, obj))
                         End If

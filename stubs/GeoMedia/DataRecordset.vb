@@ -134,6 +134,15 @@ Namespace Intergraph.GeoMedia.GDO
             mClosed = False
         End Sub
 
+        ''' <summary>A recordset of its own on the same rows (not read again), standing on the row of bookmark.</summary>
+        Friend Function CopyAt(ByVal bookmark As Object) As PClient.GRecordset
+            Dim rs As PClient.GRecordset = DirectCast(MemberwiseClone(), PClient.GRecordset)
+            rs.mFields = Nothing : rs.mNotification = Nothing : rs.mProperties = Nothing : rs.mBuffer = Nothing
+            rs.mRows = New List(Of RowData)(mRows)
+            rs.Bookmark = bookmark
+            Return rs
+        End Function
+
         ''' <summary>Reads the query again (Notification.Reopen, pipe output after Close).</summary>
         Friend Sub Reopen()
             If mQuery IsNot Nothing Then

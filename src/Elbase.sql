@@ -13,12 +13,10 @@ CREATE TABLE ANLEGGSDELTYPER (
     AnleggstyperID INTEGER
 );
 
--- Anleggstyper is read as well as AnleggstyperID (GetTekOkAnleggDataFromObjectId).
 CREATE TABLE ANLEGG (
     ID INTEGER PRIMARY KEY AUTOINCREMENT,
     Anlegg TEXT,
     AnleggstyperID INTEGER,
-    Anleggstyper INTEGER,
     MoranleggID INTEGER
 );
 

@@ -436,7 +436,7 @@ ErrorHandler2:
     ''' Counts the TekOkAnleggsdeler rows whose AnleggID equals lObjectId, joining their ids with
     ''' commas. For example, ids 7, 9 and 12 give "7,9,12" and a count of 3.
     ''' </summary>
-    Public Function GetTekOkPostIDFromAnleggsID(ByVal lObjectId As Int32, ByVal strID As String) As Int32
+    Public Function GetTekOkPostIDFromAnleggsID(ByVal lObjectId As Int32, ByRef strID As String) As Int32
         Dim pRs As PClient.GRecordset
         Dim strSql As String
 
@@ -522,7 +522,7 @@ ErrorHandler:
     ''' strID must be a comma-separated list of numbers, because it goes unquoted into IN (...). For
     ''' example, "3,5" becomes IN (3,5). An empty strID returns 0 without running a query.
     ''' </summary>
-    Public Function GetAllTraceIdFromTekOkObjectID(ByVal strGisID As String, ByVal strID As String) As Int32
+    Public Function GetAllTraceIdFromTekOkObjectID(ByRef strGisID As String, ByVal strID As String) As Int32
         Dim pRs As PClient.GRecordset
         Dim strSql As String
         Dim iCount As Int32

@@ -110,7 +110,7 @@ err_:
     ''' <summary>
     ''' Counts the rows in the point link table whose object id is in strID.
     ''' </summary>
-    Public Function GetAllPointIdFromTekOkObjectID(ByVal strGisID As String, ByVal strID As String) As Integer
+    Public Function GetAllPointIdFromTekOkObjectID(ByRef strGisID As String, ByVal strID As String) As Integer
         On Error GoTo err_
         'Hent alle punkt id'er i tabellen Point_LinkTekOk
         'Input strID kommer med en ',' foran
@@ -159,7 +159,7 @@ err_:
     ''' <summary>
     ''' Same as the point version, but reads the cable link table.
     ''' </summary>
-    Public Function GetAllCableIdFromTekOkObjectID(ByVal strGisID As String, ByVal strID As String) As Integer
+    Public Function GetAllCableIdFromTekOkObjectID(ByRef strGisID As String, ByVal strID As String) As Integer
         On Error GoTo err_
         'Hent alle kabel id'er i tabellen Cable_LinkTekOk
         'Input strID kommer med en ',' foran
@@ -202,7 +202,7 @@ err_:
     ''' Counts the Anleggsdeler rows whose KatalogerID equals lObjectId. Despite its name, lObjectId
     ''' is used as a catalogue id here.
     ''' </summary>
-    Public Function GetTekOkPostIDFromKatalogID(ByVal lObjectId As Integer, ByVal strID As String) As Integer
+    Public Function GetTekOkPostIDFromKatalogID(ByVal lObjectId As Integer, ByRef strID As String) As Integer
         On Error GoTo err_
         Dim strCriteria As String
         Dim rs As GRecordset
@@ -252,7 +252,7 @@ err_:
         MsgBox(Err.Description & iFeil, MsgBoxStyle.OkOnly, "NoGMVisEgenskEnergi.clsEnergyUtils.GetTekOkPostIDFromKatalogID")
         GoTo eExit_
     End Function
-    Public Function GetTekOkPostIDFromAnleggsIDAll(ByVal strID As String, ByVal strPostID As String) As Integer
+    Public Function GetTekOkPostIDFromAnleggsIDAll(ByVal strID As String, ByRef strPostID As String) As Integer
         On Error GoTo err_
         Dim strCriteria As String
         Dim rs As GRecordset
@@ -442,7 +442,7 @@ err_:
         'Hent Anlegg fra rs - er navnet på anlegget
         Anleggsnavn = rs.GetString("Anlegg", "")
         'Hent AnleggTypeId from rs open on table Anlegg
-        lAnleggTypeId = rs.GetInteger("Anleggstyper", 0)
+        lAnleggTypeId = rs.GetInteger("AnleggstyperID", 0)
         'Åpne tabell Anleggstyper med kriterie Anleggstyper.ID = lAnleggTypeId hentet fra rs
         strCriteria = "ID=" & lAnleggTypeId
         rs = CreateTableRS(MapElConnection, TekOkAnleggstyper, strCriteria)
@@ -502,7 +502,7 @@ err_:
         'Hent Anlegg fra rs - er navnet på anlegget
         Anleggsnavn = rs.GetString("Anlegg", "")
         'Hent AnleggTypeId from rs open on table Anlegg
-        lAnleggTypeId = rs.GetInteger("Anleggstyper", 0)
+        lAnleggTypeId = rs.GetInteger("AnleggstyperID", 0)
         'Åpne tabell Anleggstyper med kriterie Anleggstyper.ID = lAnleggTypeId hentet fra rs
         strCriteria = "ID=" & lAnleggTypeId
         rs = CreateTableRS(MapElConnection, TekOkAnleggstyper, strCriteria)

@@ -326,7 +326,19 @@ Err_Handler:
     End Function
 
     Public Function GetCableStednrFromObjectId(ByRef lObject_Id As Integer) As Integer
+        On Error GoTo Err_Handler
+        Dim rs As Intergraph.GeoMedia.PClient.GRecordset
+        ' 0 when the cable has no row in the Cascade cable table.
         GetCableStednrFromObjectId = 0
+        rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection, OpenNIS.CascadeCableTableName, "KAB_ID = " & CStr(lObject_Id))
+        If Not rs.EOF Then GetCableStednrFromObjectId = Gardeto.WinMap.Felles.GeoMediaExtensions.GetInteger(rs, OpenNIS.gstrCascade_Sted, 0)
+        rs.Close()
+Err_Handler_Exit:
+        NOFinalReleaseComObject(rs)
+        Exit Function
+Err_Handler:
+        MsgBox(Err.Description, MsgBoxStyle.OkOnly, "clsEnergyUtils.GetCableStednrFromObjectId")
+        GoTo Err_Handler_Exit
     End Function
 
     Public Function GetTraceIdFromObjectId(ByRef lObject_Id As Integer) As Integer

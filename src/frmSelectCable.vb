@@ -20,6 +20,7 @@ Public Class frmSelectCable
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        mlSelectedCableId = 0
         Me.Hide()
     End Sub
 

@@ -6,7 +6,7 @@ Public Class EnergyUtilsLookupTests
         Dim h As New Host
         h.Sql("INSERT INTO ANLEGGSTYPER VALUES (1, 'Nettstasjon'), (2, 'Kabelanlegg');
             INSERT INTO ANLEGGSDELTYPER VALUES (21, 'Bygning', 1), (22, 'Trafo', 1), (14, 'Jordkabel', 2);
-            INSERT INTO ANLEGG (ID, Anlegg, AnleggstyperID, Anleggstyper) VALUES (5, 'NS Sentrum', 1, 1);
+            INSERT INTO ANLEGG (ID, Anlegg, AnleggstyperID) VALUES (5, 'NS Sentrum', 1);
             INSERT INTO KATALOGER (ID, t1, KatalogerID) VALUES (7, 'Betong', 4);
             INSERT INTO ANLEGGSDELER (ID, Komponentnavn, AnleggsdeltyperID, AnleggID, Morpost, KatalogerID, Postnr, Antall) VALUES
                 (100, 'Bygg A', 21, 5, 0, 7, 900, 3), (101, 'T''1', 22, 5, 100, 7, NULL, NULL), (102, 'K1', 14, 5, 100, NULL, NULL, NULL);
@@ -51,9 +51,10 @@ Public Class EnergyUtilsLookupTests
             Assert.Equal(3, eu.GetTraceIdFromObjectId(102))
             Assert.Equal(2, eu.GetTraceIdFromObjectIdAll(102, traces))
             Assert.Equal({3, 13}, traces.Cast(Of Integer))
-            Assert.Equal(2, eu.GetAllTraceIdFromTekOkObjectID("", "100,102"))
-            Assert.Equal(1, eu.GetAllPointIdFromTekOkObjectID("", "100,102"))
-            Assert.Equal(1, eu.GetAllCableIdFromTekOkObjectID("", "100,102"))
+            Dim traceIds As String = "", pointIds As String = "", cableIds As String = ""
+            Assert.Equal({2, 1, 1}, {eu.GetAllTraceIdFromTekOkObjectID(traceIds, "100,102"), eu.GetAllPointIdFromTekOkObjectID(pointIds, "100,102"),
+                                     eu.GetAllCableIdFromTekOkObjectID(cableIds, "100,102")})
+            Assert.Equal({"3,13", "1", "2"}, {traceIds, pointIds, cableIds})
             Assert.Equal("", ui.Message)
         End Using
     End Sub
@@ -89,9 +90,10 @@ Public Class EnergyUtilsLookupTests
             Assert.Equal(101, eu.GetTekOkIdFromName(22, "T'1"))
             Assert.Equal(3, eu.GetTekOkCountFromObjectId(100))
             Assert.Equal(2, eu.GetTekokLegalAnleggTypeFromObjectId(102))
-            Assert.Equal(3, eu.GetTekOkPostIDFromAnleggsID(5, ""))
-            Assert.Equal(2, eu.GetTekOkPostIDFromKatalogID(7, ""))
-            Assert.Equal(3, eu.GetTekOkPostIDFromAnleggsIDAll("5", ""))
+            Dim postIds As String = "", catalogPostIds As String = "", allPostIds As String = ""
+            Assert.Equal({3, 2, 3}, {eu.GetTekOkPostIDFromAnleggsID(5, postIds), eu.GetTekOkPostIDFromKatalogID(7, catalogPostIds),
+                                     eu.GetTekOkPostIDFromAnleggsIDAll("5", allPostIds)})
+            Assert.Equal({"100,101,102", "100,101", "100,101,102"}, {postIds, catalogPostIds, allPostIds})
             Assert.Equal("", ui.Message)
         End Using
     End Sub

@@ -6,7 +6,7 @@ Public Class EnergyUtilsOtherTests
     <Fact>
     Public Sub PlaceNumberLookupsFindTheMatchingRowOrZero()
         Dim h As New Host
-        h.Sql("INSERT INTO ANLEGGSDELER (ID, Komponentnavn, STED_NR) VALUES (1, 'K1', 30), (2, 'K''2', 31); " &
+        h.Sql("INSERT INTO ANLEGGSDELER (ID, Komponentnavn, STED_NR, KAB_ID) VALUES (1, 'K1', 30, NULL), (2, 'K''2', 31, 202); " &
               "INSERT INTO GNIS_Knutepunkt (ID, Navn) VALUES (5, 'N1'), (6, 'N''2'); " &
               "INSERT INTO NDS_KNUTEPUNKT VALUES (70, 700), (71, 701)")
         Dim eu As New EnergyUtils
@@ -15,6 +15,7 @@ Public Class EnergyUtilsOtherTests
             Assert.Equal(2, eu.GetCableIdFromCableName("K'2"))
             Assert.Equal(6, eu.GetMapNodeIdFromNodeName("N'2"))
             Assert.Equal(71, eu.GetKnutIdFromKompId(701))
+            Assert.Equal(31, eu.GetCableStednrFromObjectId(202))
             Assert.Equal({0, 0, 0, 0, 0}, {eu.GetCableIdFromStednr(99), eu.GetKnutIdFromKompId(799), eu.GetMapCableIdFromCableName("K1"),
                                            eu.GetCableTypeFromObjectId(2), eu.GetCableStednrFromObjectId(2)})
             Assert.Equal("", ui.Message)

@@ -29,10 +29,12 @@ Public Class EnergyUtilsWriteTests
         ' SaveCableType writes on the ADO connection that clsOpenNIS.Open_Base opened.
         gADOConn = Nothing
         Assert.Equal(0, New clsOpenNIS().Open_Base("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & h.DbFile, ""))
-        h.Sql("INSERT INTO NDR_ADM_DATA VALUES (@p0, 'Sted', 1), (@p1, 'Annet', 1)", eu.GetCableStednrFromObjectId(504), 900)
+        h.Sql("INSERT INTO ANLEGGSDELER (ID, STED_NR, KAB_ID) VALUES (1, 40, 504), (2, 41, 505);
+            INSERT INTO NDR_ADM_DATA VALUES (40, 'Sted A', 1), (41, 'Sted B', 1), (900, 'Annet', 1)")
         eu.SaveCableType(504, 9)
+        eu.SaveCableType(505, 8)
         gADOConn.Close()
-        Assert.Equal("9 1", h.Sql("SELECT group_concat(Type, ' ') FROM NDR_ADM_DATA"))
+        Assert.Equal("9 8 1", h.Sql("SELECT group_concat(Type, ' ') FROM NDR_ADM_DATA"))
     End Sub
 
     <Fact>

@@ -20,11 +20,14 @@ Public Class SelectCableFormTests
     End Sub
 
     <Fact>
-    Public Sub AvbrytClosesTheDialog()
+    Public Sub AvbrytClosesTheDialogAndChoosesNoCable()
         Dim form As New frmSelectCable
         form.AddItem("11  Kabel A", 11)
         Using ui As New UiHelper
-            ui.OnForm(form.Text, Sub(f) Button(f, "Avbryt").PerformClick())
+            ui.OnForm(form.Text, Sub(f)
+                                     CType(f.Controls("lstCables"), ListBox).SelectedIndex = 0
+                                     Button(f, "Avbryt").PerformClick()
+                                 End Sub)
             form.ShowDialog()
         End Using
         Assert.False(form.Visible)

@@ -177,10 +177,10 @@ Public Class PolylineDigitizer
         If pt Is Nothing Then Exit Sub
         If _pan Is Nothing Then
             _pan = New PanWrap
-            _pan.MapView = _mapview
+            _pan.MapView = GeoMediaExtensionsNIS.GetMapView
         End If
         Dim windowX, windowY As Double
-        _mapview.WorldToWindow(pt.X, pt.Y, pt.Z, windowX, windowY)
+        GeoMediaExtensionsNIS.GetMapView.WorldToWindow(pt.X, pt.Y, pt.Z, windowX, windowY)
         ' CInt rounds to the nearest whole number, so AutoPan gets whole coordinates only.
         _pan.AutoPan(CInt(windowX), CInt(windowY))
         ' DynamicPoint is called only once a geometry exists, because until then there is nothing

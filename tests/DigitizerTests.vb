@@ -45,6 +45,7 @@ Public Class DigitizerTests
             Click(ec, 200, 200)
             Click(ec, 200, 300)
             ec.RaiseDblClick()
+            ec.RaiseMouseUp(200, 300)
             ' The command ends the next line itself and drops the point the stretch line ran to.
             Click(ec, 400, 400)
             Click(ec, 500, 400)

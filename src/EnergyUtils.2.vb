@@ -315,6 +315,7 @@ Err_:
 
             On Error GoTo Err_Table
             ' Opprett recordset type fra Anleggstype sin ID
+            Gardeto.WinMap.Felles.modUtilGM.NOFinalReleaseComObject(rsObject)
             rsObject = OpenNIS.CreateTableRS(OpenNIS.MapElConnection, _
                             "Anleggstyper", "ID = " & CStr(lAnleggsid))
 
@@ -440,17 +441,20 @@ Err_Open:
 
         ' Instead of touching the row, this writes an entry into the modification log table
         ' directly, inside a transaction. The entry is written between DisableModificationLog and
-        ' EnableModificationLog, and EnableModificationLog is reached only after the commit.
+        ' EnableModificationLog, and EnableModificationLog runs at Exit_, after the commit or the
+        ' rollback.
         On Error GoTo Err_
 
         Dim rs As Intergraph.GeoMedia.PClient.GRecordset = Nothing
         Dim bInTrans As Boolean
+        Dim bLogDisabled As Boolean
         Dim objDatabase As Intergraph.GeoMedia.PClient.GDatabase
         Dim strTable As String
         Dim strSelect As String
 
         objDatabase = CType(objConn, Intergraph.GeoMedia.PClient.DGMConnection).Database
         DisableModificationLog(objConn)
+        bLogDisabled = True
 
         objDatabase.BeginTrans()
         bInTrans = True
@@ -532,14 +536,13 @@ Err_Open:
         objDatabase.CommitTrans()
         bInTrans = False
 
-        EnableModificationLog(objConn)
-
 Exit_:
         System.Windows.Forms.Application.DoEvents()
         If bInTrans Then
             objDatabase.Rollback()
             bInTrans = False
         End If
+        If bLogDisabled Then EnableModificationLog(objConn)
         Gardeto.WinMap.Felles.modUtilGM.NOFinalReleaseComObject(rs)
         Gardeto.WinMap.Felles.modUtilGM.NOReleaseComObject(objDatabase)
         Exit Sub

@@ -124,7 +124,7 @@ ERR_OPEN:
 End Sub
     ''' <summary>
     ''' Runs strSQLCommand on MapElConnection through the ExecuteSQL extension, not on a connection
-    ''' passed in. The result is lRadIndex, which is never assigned, so it is always 0.
+    ''' passed in. The result is lRadIndex: 0, or -1 when the statement failed (shown in H_Err).
     ''' </summary>
     Public Function Execute(ByRef strSQLCommand As String) As Integer
         Dim ocnMapelWin As PClient.GDatabase
@@ -136,9 +136,6 @@ End Sub
         ocnMapelWin = CType(MapElConnection.Database, PClient.GDatabase)
         objExecuteSQL = CType(ocnMapelWin.GetExtension("ExecuteSQL"), ExecuteSQL)
         objExecuteSQL.SQL = strSQLCommand
-        ' From here on, errors are ignored, so a failing statement is not reported. H_Err only
-        ' covers getting the database and the extension.
-        On Error Resume Next
         objExecuteSQL.Execute()
 
 Err_:
@@ -148,6 +145,7 @@ Err_:
         Exit Function
 H_Err:
         MsgBox(Err.Description, , "NISAddCable.clsEnergyUtils.Execute")
+        lRadIndex = -1
         GoTo Err_
     End Function
 
@@ -193,9 +191,9 @@ H_Err:
 
         Do While rs.EOF = False
 
-            ' The item text is the id and KAB_NAVN, both read as integers and joined by two
-            ' spaces. The item value is KAB_ID.
-            mfrmSelectCable.AddItem(rs.GetInteger("KAB_ID", 0) & "  " & rs.GetInteger("KAB_NAVN", 0), rs.GetInteger("KAB_ID", 0))
+            ' The item text is the id and the KAB_NAVN text, joined by two spaces. The item value
+            ' is KAB_ID.
+            mfrmSelectCable.AddItem(rs.GetInteger("KAB_ID", 0) & "  " & rs.GetString("KAB_NAVN", ""), rs.GetInteger("KAB_ID", 0))
             rs.MoveNext()
         Loop
 
@@ -782,11 +780,11 @@ H_Err:
                     WM3CABLEID.Value = lWM3CableID
                 End If
                 .Update()
-                Gisid = Nothing
-                tekokID = Nothing
-                WM3CABLEID = Nothing
-                FrammeID = Nothing
-                MapBaseId = Nothing
+                NOFinalReleaseComObject(Gisid)
+                NOFinalReleaseComObject(tekokID)
+                NOFinalReleaseComObject(WM3CABLEID)
+                NOFinalReleaseComObject(FrammeID)
+                NOFinalReleaseComObject(MapBaseId)
                 .Close()
             End With
             ds.CommitTrans()
@@ -803,6 +801,7 @@ Err_:
         NOFinalReleaseComObject(tekokID)
         NOFinalReleaseComObject(WM3CABLEID)
         NOFinalReleaseComObject(FrammeID)
+        NOFinalReleaseComObject(MapBaseId)
         NOFinalReleaseComObject(rs0)
         NOFinalReleaseComObject(FieldA)
         NOFinalReleaseComObject(rs)

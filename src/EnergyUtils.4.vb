@@ -76,7 +76,7 @@ Partial Public Class EnergyUtils
 
             End If
             GetTekOkObjectIdFromTraceId = 0
-            Exit Function
+            GoTo ReleaseComObj
         End If
 
         lError = 10
@@ -122,6 +122,7 @@ Partial Public Class EnergyUtils
 
                 lError = 27
 
+                modUtilGM.NOFinalReleaseComObject(rsOther)
                 rsOther = OpenNIS.CreateTableRS(OpenNIS.MapElConnection, OpenNIS.TekOkAnleggsdeler, strCriteria)
 
                 lError = 28
@@ -185,6 +186,7 @@ ReleaseComObj:
         If rs IsNot Nothing Then
             modUtilGM.NOFinalReleaseComObject(rs)
         End If
+        modUtilGM.NOFinalReleaseComObject(rsOther)
         Exit Function
 
 ' Shows the error description followed directly by the step marker, e.g. "...28", and then
@@ -228,7 +230,7 @@ GetError:
 
             End If
             GetTekOkObjectIdFromCableId = 0
-            Exit Function
+            GoTo ReleaseComObj
         End If
 
         lError = " 3"

@@ -111,7 +111,7 @@ ErrorHandler:
         If pRs.BOF And pRs.EOF Then
             If iSelect = 0 Then
             End If
-            Return 0
+            GoTo ExitSub
         End If
 
         lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0).ToInt
@@ -145,7 +145,7 @@ ErrorHandler:
         If pRs.BOF And pRs.EOF Then
             If iSelect = 0 Then
             End If
-            Return 0
+            GoTo ExitSub
         End If
 
         lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0).ToInt
@@ -184,7 +184,7 @@ ErrorHandler:
         If pRs.BOF And pRs.EOF Then
             If iSelect = 0 Then
             End If
-            Return 0
+            GoTo ExitSub
         End If
 
         pRs.MoveFirst()
@@ -209,6 +209,7 @@ ErrorHandler:
                 j = 25
                 strTmp = "Komponentnavn"
                 strSql = "ID=" & objColl.Item(i)
+                NOFinalReleaseComObject(pRs)
                 pRs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strSql)
                 If pRs.EOF And pRs.BOF Then
                     sTekOkName = ""
@@ -364,7 +365,7 @@ ErrorHandler2:
         On Error GoTo ErrorHandler
         pRs = CreateTableRS(MapElConnection, TraceLinkTekOkTableName, strSql)
         If pRs.BOF And pRs.EOF Then
-            Return 0
+            GoTo ExitSub
         End If
         On Error GoTo ErrorHandler2
         If Not pRs.EOF Then

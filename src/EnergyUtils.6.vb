@@ -82,6 +82,7 @@ Partial Public Class EnergyUtils
         End If
         strCriteria = "ID = " & AnleggsdeltyperId
         'Åpne Anleggsdeltyper med kriterie Anleggsdeltyper.ID = AnleggsdeltyperId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggsdeltyper, strCriteria)
         If Not rs.EOF Then
             'Hent feltet Anleggsdel fra tabell Anleggsdeltyper
@@ -400,6 +401,7 @@ err_:
         lAnleggsTypeId = rs.GetInteger("AnleggstyperID", 0)
         'Åpne tabell Anleggstyper med kriterie Anleggstyper.ID = lAnleggTypeId hentet fra rs
         strCriteria = "ID=" & lAnleggsTypeId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggstyper, strCriteria)
         If rs.EOF And rs.BOF Then
             GetTekOkAnleggTypeFromAnleggId = ""
@@ -445,6 +447,7 @@ err_:
         lAnleggTypeId = rs.GetInteger("AnleggstyperID", 0)
         'Åpne tabell Anleggstyper med kriterie Anleggstyper.ID = lAnleggTypeId hentet fra rs
         strCriteria = "ID=" & lAnleggTypeId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggstyper, strCriteria)
         If rs.EOF And rs.BOF Then
             GetTekOkAnleggTypeFromAnleggId2 = ""
@@ -494,6 +497,7 @@ err_:
         lAnleggId = rs.GetInteger("AnleggId", 0)
         'Åpne Anlegg med kriterie AnleggId = ID
         strCriteria = "ID=" & lAnleggId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnlegg, strCriteria)
         If rs.EOF And rs.BOF Then
             GetTekOkAnleggDataFromObjectId = False
@@ -505,6 +509,7 @@ err_:
         lAnleggTypeId = rs.GetInteger("AnleggstyperID", 0)
         'Åpne tabell Anleggstyper med kriterie Anleggstyper.ID = lAnleggTypeId hentet fra rs
         strCriteria = "ID=" & lAnleggTypeId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggstyper, strCriteria)
         If rs.EOF And rs.BOF Then
             GetTekOkAnleggDataFromObjectId = False
@@ -542,6 +547,7 @@ err_:
 
         'Åpne Anleggsdeler med kriterie Anleggsdeler.ID = lObjektId
         strCriteria = "ID=" & lObjektId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strCriteria)
         If rs.EOF And rs.BOF Then GoTo Errh
         'Hent AnleggId from rs open on table Anleggsdeler
@@ -573,6 +579,7 @@ err_:
 
         'Åpne Anleggsdeler med kriterie Anleggsdeler.ID = lObjektId
         strCriteria = "ID=" & lObjektId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strCriteria)
         If rs.EOF And rs.BOF Then GoTo Errh
         'Hent AnleggId from rs open on table Anleggsdeler
@@ -631,6 +638,7 @@ err_:
 
         'Åpne Anleggsdeler med kriterie Anleggsdeler.ID = lObjektId
         strCriteria = "ID=" & lObjektId
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strCriteria)
         If rs.EOF And rs.BOF Then GoTo Errh
         'Hent AnleggId from rs open on table Anleggsdeler
@@ -726,11 +734,13 @@ err_:
 
         'Åpne Kataloger med kriterie ID = lCatalogValue
         strCriteria = "ID=" & lCatalogValue
+        NOFinalReleaseComObject(rs)
         rs = CreateTableRS(MapElConnection, TekOkKataloger, strCriteria)
         If rs.EOF And rs.BOF Then GoTo Errh
         'Get digit value for catalog
         lCatalogValue = rs.GetInteger("KatalogerID", 0)
         GetTekOkCatalogValue = lCatalogValue
+        strCatalogValue = CStr(lCatalogValue)
 Errh:
 
         NOFinalReleaseComObject(rs)

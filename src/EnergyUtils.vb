@@ -44,7 +44,7 @@ Partial Public Class EnergyUtils
         While rs.EOF = False
             Bardunes.Add(rs.GetInteger("KOMP_ID"), Nothing, Nothing, Nothing)
             BardunTypes.Add(rs.GetInteger("OBJ_TYPE"), Nothing, Nothing, Nothing)
-            BardunNames.Add(rs.GetInteger("KOMP_NAVN"), Nothing, Nothing, Nothing)
+            BardunNames.Add(rs.GetString("KOMP_NAVN"), Nothing, Nothing, Nothing)
             rs.MoveNext()
         End While
         rs.Close()
@@ -143,23 +143,27 @@ Err_Handler:
             ' Slett traceLink
             strWhere = gstrObject_ID & " = " & lObject_Id & " and " & gstrGIS_ID & " = " & lGisId
             rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), TraceLinkTableName, strWhere)
-            rs.Delete()
+            If Not rs.EOF Then rs.Delete()
             rs.Close()
 
             ' Slett cableLink
             rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), CableLinkTableName, strWhere)
-            rs.Delete()
+            If Not rs.EOF Then rs.Delete()
             rs.Close()
 
             ' Slett sectionLink
             rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), SectionLinkTableName, strWhere)
-            rs.Delete()
-            rs.MoveNext()
+            If Not rs.EOF Then
+                rs.Delete()
+                rs.MoveNext()
+            End If
             rs.Close()
 
             rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), ContainerLinkTableName, strWhere)
-            rs.Delete()
-            rs.MoveNext()
+            If Not rs.EOF Then
+                rs.Delete()
+                rs.MoveNext()
+            End If
             rs.Close()
 
             DeleteCableLinkFromCableAndGisId = True
@@ -637,15 +641,19 @@ Err_Handler:
 
         On Error GoTo Err_Handler
         Dim lSted_Nr As Integer
+        Dim bTransStarted As Boolean
         lSted_Nr = GetCableStednrFromObjectId(lCableObjectID)
 
         ' The update runs in its own transaction on gADOConn, apart from the GeoMedia connection,
         ' so gADOConn must already be open (clsOpenNIS.Open_Base).
         gADOConn.BeginTrans()
+        bTransStarted = True
         gADOConn.Execute("UPDATE " & OpenNIS.CascadeAdmTableName() & " SET Type=" & lType & " WHERE STED_NR=" & lSted_Nr)
         gADOConn.CommitTrans()
+        bTransStarted = False
 
 Err_Handler_Exit:
+        If bTransStarted = True Then gADOConn.RollbackTrans()
         Exit Sub
 Err_Handler:
         MsgBox(Err.Description, MsgBoxStyle.OkOnly, "NISWM3Conversion.clsEnergyUtils.SaveCableType")

@@ -102,7 +102,7 @@ Public Class EnergyUtilsLookupTests
     Public Sub MotherChildAndBuildingTrafo()
         Dim h = Seed()
         h.Sql("INSERT INTO ANLEGGSDELER (ID, OVER_ID, OBJ_TYPE, KOMP_ID, KOMP_NAVN) VALUES
-            (200, 100, 62, 200, '1'), (201, 100, 63, 201, '2'), (202, 100, 10, 202, '3')")
+            (200, 100, 62, 200, 'Bardun 1'), (201, 100, 63, 201, 'Bardun 2'), (202, 100, 10, 202, '3')")
         Dim eu As New EnergyUtils
         Dim building, trafo As Integer
         Dim bardunes As New Collection, types As New Collection, names As New Collection
@@ -123,7 +123,7 @@ Public Class EnergyUtilsLookupTests
             eu.GetBardunes(100, bardunes, types, names)
             Assert.Equal({200, 201}, bardunes.Cast(Of Integer))
             Assert.Equal({62, 63}, types.Cast(Of Integer))
-            Assert.Equal({1, 2}, names.Cast(Of Integer))
+            Assert.Equal({"Bardun 1", "Bardun 2"}, names.Cast(Of String))
             Assert.Equal("", ui.Message)
         End Using
     End Sub
@@ -142,6 +142,7 @@ Public Class EnergyUtilsLookupTests
             Assert.Equal(1L, h.Sql("SELECT COUNT(*) FROM KATALOGER WHERE t1 = 'SLUTTBRUKER' AND AnleggsdeltyperID = 61 AND ID = @p0", consumer))
             Assert.Equal(1L, h.Sql("SELECT COUNT(*) FROM ANLEGG WHERE Anlegg = 'Overført fra kart' AND AnleggstyperID = 11 AND ID = @p0", anlegg))
             Assert.Equal(4, eu.GetTekOkCatalogValue(100, value))
+            Assert.Equal("4", value)
             Assert.Equal("", ui.Message)
         End Using
     End Sub

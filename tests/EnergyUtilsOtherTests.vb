@@ -47,9 +47,10 @@ Public Class EnergyUtilsOtherTests
             Assert.Equal(0, eu.Execute("INSERT INTO NDR_ADM_DATA VALUES (1, 'Sted', 2)"))
             eu.ReopenConnection()
             eu.Execute("UPDATE NDR_ADM_DATA SET NAVN = 'Nytt'")
-            ' A failing statement is not reported.
-            eu.Execute("UPDATE Finnes_ikke SET x = 1")
             Assert.Equal("", ui.Message)
+            ' A failing statement is reported.
+            eu.Execute("UPDATE Finnes_ikke SET x = 1")
+            Assert.Single(ui.Messages)
         End Using
         Assert.Equal("Nytt", h.Sql("SELECT NAVN FROM NDR_ADM_DATA"))
         Assert.Equal(PClient.ConnectionConstants.gmcStatusOpen, h.Connection.Status)

@@ -69,6 +69,21 @@ Public Class EnergyUtilsWriteTests
     End Sub
 
     <Fact>
+    Public Sub CableLinkIsDeletedFromTheOtherTablesWhenOneHasNoRow()
+        Dim h As New Host
+        Dim tables() As String = {"NIS_TekOkSkare_Link", "NIS_TekOkSnitt_Link", "NIS_TekOkRor_Link"}
+        For Each t As String In tables
+            h.Sql("INSERT INTO " & t & " (GIS_ID, Objekt_ID) VALUES (7, 5)")
+        Next
+        Dim eu As New EnergyUtils
+        Using ui As New UiHelper
+            Assert.True(eu.DeleteCableLinkFromCableAndGisId(5, 7, 0))
+            Assert.Equal("", ui.Message)
+        End Using
+        Assert.Equal({0L, 0L, 0L}, Array.ConvertAll(tables, Function(t) CLng(h.Sql("SELECT COUNT(*) FROM " & t))))
+    End Sub
+
+    <Fact>
     Public Sub DeleteWithoutLinkRowShowsMessageAndFails()
         Dim h As New Host
         Dim eu As New EnergyUtils
@@ -137,6 +152,20 @@ Public Class EnergyUtilsWriteTests
         Assert.Equal("ANLEGGSDELER ID", h.Sql("SELECT group_concat(TableName || ' ' || KeyField1) FROM ModifiedTables"))
         Assert.Equal("1 5 1 " & session & ", 2 6 1 " & session,
                      h.Sql("SELECT group_concat(Type || ' ' || KeyValue1 || ' ' || ModifiedTableID || ' ' || SessionID, ', ') FROM ModificationLog"))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedLoggedEditTurnsTheLogBackOn()
+        Dim h As New Host
+        ' No GModifiedTables row, so the modified-tables table cannot be opened.
+        h.Sql("INSERT INTO GAliasTable VALUES ('GModifications', 'ModificationLog')")
+        Dim eu As New EnergyUtils
+        Dim props As PClient.ExtendedPropertySet = h.Connection.Database.GetExtension("ExtendedPropertySet")
+        Using ui As New UiHelper
+            eu.FakePointUpdate___(5, h.Connection)
+            Assert.Contains("Feil ved åpning av tabell", ui.Message)
+        End Using
+        Assert.False(CBool(props.GetValue("DisableModificationLogging")))
     End Sub
 
     ' A table Touched that notes each row update of the component, place and trace tables.

@@ -2,10 +2,11 @@ Public Class SelectCableTests
 
     Private Const Title As String = "Velg en kabel fra trase med flere kabler"
 
-    ' Cables 102 "K1" and 103 (blank name) share trace 3 and container 6; trace 8 has 102 only.
+    ' Cables 102 "K1" (cable name "Kabel 1") and 103 (blank names) share trace 3 and container 6;
+    ' trace 8 has 102 only.
     Private Shared Function Seed() As Host
         Dim h As New Host
-        h.Sql("INSERT INTO ANLEGGSDELER (ID, Komponentnavn, KAB_ID) VALUES (102, 'K1', 102), (103, ' ', 103);
+        h.Sql("INSERT INTO ANLEGGSDELER (ID, Komponentnavn, KAB_ID, KAB_NAVN) VALUES (102, 'K1', 102, 'Kabel 1'), (103, ' ', 103, NULL);
             INSERT INTO NIS_TekOkTrase_Link (GIS_ID, Objekt_ID) VALUES (3, 102), (3, 103), (8, 102);
             INSERT INTO NIS_TekOkRor_Link (Objekt_ID, Ror_ID, GIS_Type) VALUES (102, 6, 2), (103, 6, 2), (104, 6, 1);")
         Return h
@@ -34,7 +35,7 @@ Public Class SelectCableTests
             Assert.Equal(103, eu.GetCableFromCollection(New Collection From {102, 103}))
             Assert.Equal("", ui.Message)
         End Using
-        Assert.Equal({"K1|103", "K1|103", "102  0|103  0"}, listed)
+        Assert.Equal({"K1|103", "K1|103", "102  Kabel 1|103  "}, listed)
     End Sub
 
     <Fact>

@@ -152,6 +152,9 @@ Public Module GeoMediaExtensionsNIS
         Dim objMapWindow As GeoMedia.MapWindow, objMapView As MapviewLib.GMMapView
 
         objMapWindow = GetActiveWindow()
+        If (objMapWindow Is Nothing) Then
+            Return Nothing
+        End If
         objMapView = objMapWindow.MapView
 
         '-- utils

@@ -243,6 +243,8 @@ Public Class ObjectMarker
         ' Only the current record of the pipe's output is marked.
         Call RS_MarkCurrent(rs)
         i = Me.mobjGeomEditService.GeometryCount()
+        NOFinalReleaseComObject(rs)
+        NOFinalReleaseComObject(opo)
         Return i
     End Function
 
@@ -544,8 +546,26 @@ L2:
             End If
 
         ElseIf Me.IsAreaGeometry(geometry) Then
-            ' Area input must be a PolygonGeometry here, since it is cast directly.
-            pts = CType(geometry, Intergraph.GeoMedia.PBasic.PolygonGeometry).Points
+            Dim rect As Intergraph.GeoMedia.PBasic.RectangleGeometry = TryCast(geometry, Intergraph.GeoMedia.PBasic.RectangleGeometry)
+            If TypeOf geometry Is Intergraph.GeoMedia.PBasic.PolygonGeometry Then
+                pts = CType(geometry, Intergraph.GeoMedia.PBasic.PolygonGeometry).Points
+            ElseIf rect IsNot Nothing Then
+                ' The four corners, turned by the rotation about the origin corner.
+                pts = NOCreateComObject("GeoMedia.Points")
+                Dim c As Double = System.Math.Cos(rect.Rotation), s As Double = System.Math.Sin(rect.Rotation)
+                For Each wh As Double() In {New Double() {0, 0}, New Double() {rect.Width, 0}, New Double() {rect.Width, rect.Height}, New Double() {0, rect.Height}}
+                    Dim corner As Intergraph.GeoMedia.PBasic.point = NOCreateComObject("GeoMedia.Point")
+                    corner.X = rect.Origin.X + wh(0) * c - wh(1) * s
+                    corner.Y = rect.Origin.Y + wh(0) * s + wh(1) * c
+                    pts.Add(corner)
+                Next
+            Else
+                ' A composite polygon widens the range by each of its parts.
+                Dim parts As Intergraph.GeoMedia.PBasic.CompositePolygonGeometry = CType(geometry, Intergraph.GeoMedia.PBasic.CompositePolygonGeometry)
+                For i As Integer = 1 To parts.Count
+                    GetGeometryRange(parts.Item(i), xmin, ymin, xmax, ymax)
+                Next
+            End If
         End If
 
         If (pts IsNot Nothing AndAlso pts.Count > 1) Then
@@ -833,6 +853,7 @@ L1:
 
             If TypeOf objGeom Is Intergraph.GeoMedia.PBasic.ArcGeometry Then
 
+                mobjGeomEditService.AppendGeometry(objGeom, mobjLinearStyle)
             ElseIf TypeOf objGeom Is Intergraph.GeoMedia.PBasic.point Then
                 objPoint = NOCreateObject("GeoMedia.PointGeometry")
                 objPoint.Origin.X = DirectCast(objGeom, Intergraph.GeoMedia.PBasic.point).X

@@ -128,6 +128,8 @@ Public Class ApplicationTests
         h.App.Document = Nothing
         Assert.Null(GeoMediaExtensionsNIS.GetLibraryConnections())
         Assert.Null(GeoMediaExtensionsNIS.GetCoordSystemsMgr())
+        h.App.ActiveWindow = Nothing
+        Assert.Null(GeoMediaExtensionsNIS.GetMapView())
         Gardeto.WinMap.Felles.gobjGeoApp = Nothing
         Assert.Null(GeoMediaExtensionsNIS.GetDocument())
         Assert.Null(GeoMediaExtensionsNIS.GetMapView())

@@ -41,6 +41,13 @@ Public Class ObjectMarkerTests
             m.MarkPoint(10, 20, 1, False, False)
             Assert.Equal("10", Xs(marks))
             Assert.Equal("-50 -50 350 450", ViewRange(h))
+            ' Areas come into view too: a rectangle at 200,300 (100 x 50) and a composite polygon.
+            Dim rect As New PBasic.RectangleGeometry With {.Width = 100, .Height = 50}
+            rect.Origin.X = 200 : rect.Origin.Y = 300
+            Dim parts As New PBasic.CompositePolygonGeometry
+            parts.Add(Square())
+            m.MarkGeometries(New List(Of Object) From {rect, parts}, 1, False, 1, True)
+            Assert.Equal("-50 -50 350 400", ViewRange(h))
             ' The line blinks three times (two pauses of 2 x 400 ms) and is left shown.
             Dim clock = Stopwatch.StartNew()
             m.MarkLine(0, 0, 40, 30)

@@ -179,11 +179,11 @@ Public Class PointDigitizer
     Protected Sub InitializeDigitizer()
         If _snap Is Nothing Then
             _snap = New SnapWrap
+            ' Set only when the snap wrapper is made, so a value set through SnapTypes stays
+            ' when InitializeDigitizer runs again.
+            _snap.SnapTypes = &H27
         End If
         _snap.MapView = GeoMediaExtensionsNIS.GetMapView
-        ' This is reapplied on every initialization, so a value set through SnapTypes is
-        ' replaced when InitializeDigitizer runs again.
-        _snap.SnapTypes = &H27
 
         If _digservice Is Nothing Then
             _digservice = New GeometryDigitizeServiceClass
@@ -211,8 +211,8 @@ Public Class PointDigitizer
     Public Sub EndDigitizer()
         NOReleaseComObject(_currentpoint)
         _currentpoint = Nothing
-        ' Clearing a WithEvents field detaches its Tick handler.
-        _digtimer = Nothing
+        ' The timer is kept for a new StartDigitize; the next mouse move starts it again.
+        _digtimer.Stop()
         If _digservice IsNot Nothing Then
             _digservice.RemoveAllGeometries()
             NOReleaseComObject(_digservice)
@@ -251,6 +251,9 @@ Public Class PointDigitizer
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         ' The disposedValue guard keeps COM objects from being released twice.
         If Not Me.disposedValue Then
+            EndDigitizer()
+            _digtimer.Dispose()
+            _digtimer = Nothing
             Me.Style = Nothing
             NOReleaseComObject(_eventcontrol)
             _eventcontrol = Nothing

@@ -91,11 +91,9 @@ Public Class PolylineDigitizer
                 Dim DigitPolyline As DGMPBasic.PolylineGeometry
                 DigitPolyline = NOCreateObject("GeoMedia.PolylineGeometry")
                 DigitPolyline.Points.Add(_currentpoint)
-                Dim digstyle As DGMPView.StyleDefinition
-                digstyle = modStyles.GetLineStyle
-                _digservice.AppendGeometry(DigitPolyline, digstyle)
-                NOFinalReleaseComObject(digstyle)
-                digstyle = Nothing
+                ' Empties the service so that it holds only this polyline, drawn in Style.
+                _digservice.RemoveAllGeometries()
+                _digservice.AppendGeometry(DigitPolyline, _digstyle)
                 NOFinalReleaseComObject(DigitPolyline)
                 DigitPolyline = Nothing
             End If
@@ -149,6 +147,9 @@ Public Class PolylineDigitizer
 
     Private Sub EventControlMouseUpEvent(ByVal sender As System.Object, ByVal e As AxIntergraph.GeoMedia.GMEventControlLib._DGMEventControlEvents_MouseUpEvent) Handles _eventcontrol.MouseUpEvent
         Dim aPoint As DGMPBasic.point = Nothing
+        ' Only a left button after this line's first click adds a point: not the button-up of a
+        ' cancelling click, nor the one that follows a double click that ended the line.
+        If e.button <> 1 Or Not started Then Exit Sub
         Try
             _currentpoint = SnapPoint(e.worldX, e.worldY, e.worldZ)
             _digservice.AppendPoint(_currentpoint)
@@ -234,11 +235,12 @@ Public Class PolylineDigitizer
 
     Public Sub InitializeDigitizer()
         If _mapview Is Nothing Then _mapview = gobjGeoApp.ActiveWindow.MapView.Dispatch
-        If _snap Is Nothing Then _snap = New SnapWrap
+        If _snap Is Nothing Then
+            _snap = New SnapWrap
+            ' Set only when the snap object is made, so a value set through SnapTypes stays.
+            _snap.SnapTypes = 39
+        End If
         _snap.MapView = _mapview
-        ' Every call sets the snap types back to 39, which overwrites any value set through
-        ' SnapTypes.
-        _snap.SnapTypes = 39
         If _digservice Is Nothing Then _digservice = New Intergraph.GeoMedia.PClient.GeometryDigitizeService
         _digservice.MapView = _mapview
     End Sub
@@ -258,8 +260,8 @@ Public Class PolylineDigitizer
         Dim mypolyline As DGMPBasic.PolylineGeometry = Nothing
         'Ta vare på polylinen:
         If _digservice.GeometryCount > 0 Then
-            ' Reads the first geometry. StartDigitize and the Polyline setter clear the service
-            ' before appending, so this is the line being drawn.
+            ' Reads the first geometry. StartDigitize, the first click and the Polyline setter clear
+            ' the service before appending, so this is the line being drawn.
             mypolyline = _digservice.GetGeometry(1)
             'Fjerner dupliserte punkter.
             mypolyline = RemoveDuplicatePoints(mypolyline)
@@ -336,12 +338,22 @@ Public Class PolylineDigitizer
             If disposing Then
                 ' Dispose managed state (managed objects).
             End If
+            ' The line handed out through Polyline stays the caller's; only the service is emptied.
+            _polyline = Nothing
             Polyline = Nothing
             Style = Nothing
             NOReleaseComObject(_mapview)
             _mapview = Nothing
             NOReleaseComObject(_eventcontrol)
             _eventcontrol = Nothing
+            _digtimer.Dispose()
+            _digtimer = Nothing
+            NOReleaseComObject(_digservice)
+            _digservice = Nothing
+            NOReleaseComObject(_snap)
+            _snap = Nothing
+            NOReleaseComObject(_pan)
+            _pan = Nothing
             ' Free unmanaged resources (unmanaged objects).
         End If
         ' After the first call, further calls do nothing.

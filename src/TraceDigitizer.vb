@@ -136,7 +136,7 @@ Public Class TraceDigitizer
 
     Private Sub EventControlMouseDownEvent(ByVal sender As System.Object, ByVal e As _DGMEventControlEvents_MouseDownEvent) Handles _eventcontrol.MouseDownEvent
         ' The left button is handled in MouseUp. The right button removes a point. Any other
-        ' button cancels without Cleanup, so events keep arriving.
+        ' button cleans up and cancels, as Escape does.
         If e.button = 1 Then Exit Sub
 
         If e.button = 2 Then
@@ -144,6 +144,7 @@ Public Class TraceDigitizer
             _digservice.RemoveLastPoint()
             RubberBand(_currentpoint)
         Else
+            Cleanup()
             RaiseEvent Cancel()
         End If
     End Sub
@@ -190,7 +191,11 @@ Public Class TraceDigitizer
                     gobjGeoApp.SetStatusBar("Fra punkt " & StartID, 1)
                 End If
             ElseIf EndFeatureClass <> "" Then
-                If LocatePoint(e.worldX, e.worldY, EndFeatureClass, EndIDField, ID:=EndID, pointx:=_currentpoint.X, pointy:=_currentpoint.Y) Then
+                ' The feature origin is taken only on a hit, so a missed click keeps its snap.
+                Dim endx As Double, endy As Double
+                If LocatePoint(e.worldX, e.worldY, EndFeatureClass, EndIDField, ID:=EndID, pointx:=endx, pointy:=endy) Then
+                    _currentpoint.X = endx
+                    _currentpoint.Y = endy
                     ' A line may not start and end on the same feature. Digitizing continues
                     ' and nothing is appended.
                     If EndID <> StartID Then
@@ -201,7 +206,7 @@ Public Class TraceDigitizer
                         gobjGeoApp.SetStatusBar("Fra- og tilpunkt kan ikke være samme punkt", 1)
                     End If
                 Else
-                    ' The click missed an end feature, so the raw click position becomes an
+                    ' The click missed an end feature, so the snapped click position becomes an
                     ' intermediate vertex.
                     _digservice.AppendPoint(_currentpoint)
                 End If
@@ -227,11 +232,14 @@ Public Class TraceDigitizer
 
             If id <> "" Then
                 rs.GetGeometryObject(pt)
-                If pt Is Nothing Then MsgBox("Pt is nothing")
-                pointx = pt.Origin.X
-                pointy = pt.Origin.Y
+                If pt Is Nothing Then
+                    MsgBox("Pt is nothing")
+                Else
+                    pointx = pt.Origin.X
+                    pointy = pt.Origin.Y
 
-                NOReleaseComObject(pt)
+                    NOReleaseComObject(pt)
+                End If
             End If
 
             NOReleaseComObject(rs)
@@ -279,9 +287,12 @@ Public Class TraceDigitizer
 
 
     Public Sub InitializeDigitizer()
-        If _snap Is Nothing Then _snap = New SnapWrap()
+        If _snap Is Nothing Then
+            _snap = New SnapWrap()
+            ' Set only when the snap object is made, so a value set through SnapTypes stays.
+            _snap.SnapTypes = 39
+        End If
         _snap.MapView = GeoMediaExtensionsNIS.GetMapView()
-        _snap.SnapTypes = 39
 
         If _digservice Is Nothing Then _digservice = New GeometryDigitizeService()
         _digservice.MapView = GeoMediaExtensionsNIS.GetMapView()
@@ -353,10 +364,20 @@ Public Class TraceDigitizer
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
-            ' Setting Polyline and Style to Nothing releases their COM objects.
+            ' The line handed out through Finished and Polyline stays the caller's, so only the
+            ' service is emptied. Setting Style to Nothing releases its COM object.
+            _polyline = Nothing
             Polyline = Nothing
             Style = Nothing
             Cleanup()
+            _digtimer.Dispose()
+            _digtimer = Nothing
+            NOReleaseComObject(_digservice)
+            _digservice = Nothing
+            NOReleaseComObject(_snap)
+            _snap = Nothing
+            NOReleaseComObject(_pan)
+            _pan = Nothing
 
         End If
         Me.disposedValue = True

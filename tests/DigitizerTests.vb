@@ -35,6 +35,26 @@ Public Class DigitizerTests
     End Sub
 
     <Fact>
+    Public Sub PointDigitizerStartsAgainAfterEscapeAndTakesItsMarkerAwayOnDispose()
+        Dim ec As AxEventControl = MapWithTwoPoints()
+        Dim picked As New List(Of String), marks As Intergraph.GeoMedia.PClient.GeometryDigitizeService
+        Using ui As New UiHelper, pd As New PointDigitizer(ec)
+            AddHandler pd.PointDigitized, Sub(x, y) picked.Add(x & " " & y)
+            pd.SnapTypes = 1
+            ec.RaiseKeyUp(27)
+            pd.StartDigitize()
+            ec.RaiseMouseMove(150, 150)
+            ec.RaiseMouseUp(101, 102)
+            Assert.Equal(1, pd.SnapTypes)
+            Assert.Equal("", ui.Message)
+            marks = GetType(PointDigitizer).GetField("_digservice", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pd)
+            Assert.Equal(1, marks.GeometryCount)
+        End Using
+        Assert.Equal({"100 100"}, picked)
+        Assert.Equal(0, marks.GeometryCount)
+    End Sub
+
+    <Fact>
     Public Sub PolylineDigitizerFinishesOnDoubleClickAndCanDropTheLastPoint()
         Dim ec As AxEventControl = MapWithTwoPoints()
         Dim lines As New List(Of String), cancels As Integer
@@ -59,6 +79,25 @@ Public Class DigitizerTests
     End Sub
 
     <Fact>
+    Public Sub PolylineDigitizerDrawsInPlaceOfAGivenLineAndKeepsTheCallersSnapTypes()
+        Dim ec As AxEventControl = MapWithTwoPoints()
+        Dim lines As New List(Of String), given As New PolylineGeometry
+        given.Points.Add(New point With {.X = 0, .Y = 0})
+        Using ui As New UiHelper, pd As New PolylineDigitizer(ec)
+            AddHandler pd.Finished, Sub() lines.Add(Text(pd.Polyline))
+            pd.SnapTypes = 1
+            pd.Polyline = given
+            Click(ec, 200, 200)
+            Click(ec, 200, 300)
+            ec.RaiseDblClick()
+            Click(ec, 400, 400)
+            Assert.Equal(1, pd.SnapTypes)
+            Assert.Equal("", ui.Message)
+        End Using
+        Assert.Equal({"200 200, 200 300"}, lines)
+    End Sub
+
+    <Fact>
     Public Sub PolylineDigitizerBackspaceTakesBackAPointAndOtherButtonsCancel()
         Dim ec As AxEventControl = MapWithTwoPoints()
         Dim keys As New List(Of Integer), cancels As Integer
@@ -71,6 +110,7 @@ Public Class DigitizerTests
             ec.RaiseKeyUp(8)
             ec.RaiseKeyUp(65)
             ec.RaiseMouseDown(60, 60, button:=2)
+            ec.RaiseMouseUp(60, 60, button:=2)
             pd.EndDigitizeLine(True, False)
             Assert.Equal("10 10, 50 10", Text(pd.Polyline))
             ' The move to 50,10 (window 50,590) lay in the left and bottom edge zones.
@@ -130,6 +170,26 @@ Public Class DigitizerTests
         End Using
         Assert.Equal(0, finished)
         Assert.Equal(1, cancels)
+    End Sub
+
+    <Fact>
+    Public Sub TraceDigitizerSnapsItsVerticesAndKeepsTheCallersSnapTypes()
+        Dim ec As AxEventControl = MapWithTwoPoints()
+        Dim result As String = ""
+        Using ui As New UiHelper, td As New TraceDigitizer(ec)
+            td.StartFeatureClass = "GNIS_Knutepunkt" : td.StartIDField = "ID"
+            td.EndFeatureClass = "GNIS_Mastefeste" : td.EndIDField = "ID"
+            td.SnapTypes = 1
+            AddHandler td.Finished, Sub(line, fromId, toId) result = Text(line) & " from " & fromId & " to " & toId
+            ec.RaiseMouseUp(200, 200)
+            ec.RaiseMouseUp(299, 102)
+            ' Point 1 is no end feature: the click snaps to it and becomes a vertex.
+            ec.RaiseMouseUp(101, 102)
+            ec.RaiseDblClick()
+            Assert.Equal(1, td.SnapTypes)
+            Assert.Equal("", ui.Message)
+        End Using
+        Assert.Equal("300 100, 100 100 from 2 to ", result)
     End Sub
 
     ''' <summary>The host with network points 1 (100,100), 2 (300,100) and morePoints shown in the map; the event control of its map view.</summary>

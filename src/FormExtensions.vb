@@ -40,12 +40,14 @@ Public Module FormExtensions
 
                                     GetScreenBoundaries(screenleft, screentop, _
                                                         screenwidth, screenheight)
-                                    ' Left and top must lie at or beyond the virtual desktop's
-                                    ' top-left corner, and width and height must not exceed its
-                                    ' total span. For example, two 1920x1080 monitors side by side
-                                    ' give 0,0,3840,1080, so a 2000-pixel-wide window is still
-                                    ' accepted.
+                                    ' Left and top must lie on the virtual desktop: at or beyond
+                                    ' its top-left corner and before its far edges. Width and height
+                                    ' must not exceed its total span. For example, two 1920x1080
+                                    ' monitors side by side give 0,0,3840,1080, so a 2000-pixel-wide
+                                    ' window is still accepted, and a left of 2000 only while the
+                                    ' second monitor is there.
                                     If pleft >= screenleft And ptop >= screentop And _
+                                    pleft < screenleft + screenwidth And ptop < screentop + screenheight And _
                                     pleft2 <= screenwidth And ptop2 <= screenheight Then
                                         .Left = pleft : .Top = ptop
                                         .Width = pleft2 : .Height = ptop2

@@ -152,12 +152,10 @@ ByRef strTable As String, ByRef strFilterIds As String, ByRef strFilterField As 
 
             If Not objRs Is Nothing Then
                 With objRs
+                    ' A chunk's recordset is appended once, with all its rows.
                     If Not (.BOF And .EOF) Then
                         .MoveFirst()
-                        While Not .EOF
-                            objUnion.InputRecordsets.Append(objRs)
-                            .MoveNext()
-                        End While
+                        objUnion.InputRecordsets.Append(objRs)
                     End If
                 End With
             End If
@@ -270,6 +268,7 @@ error_handler:
         Else
             lAnleggID = rs.GetInteger("Anleggid", 0)
             strFilter = "ID = " & lAnleggID
+            NOFinalReleaseComObject(rs)
             rs = CreateTableRS(MapElConnection, TekOkAnlegg, strFilter)
             strAction = "If eof"
             If rs.EOF And rs.BOF Then

@@ -60,7 +60,7 @@ Public Class OpenNIS
     'collection with located objects
     Protected Shared _locatedobjects As LocatedObjectsCollection
 
-    Declare Function GetWindowRect Lib "user32" (ByVal hwnd As Int32, ByVal lpRect As RectType) As Int32
+    Declare Function GetWindowRect Lib "user32" (ByVal hwnd As Int32, ByRef lpRect As RectType) As Int32
     Declare Sub GetCursorPos Lib "user32" (ByRef Pt As MSPOINT)
 
     Public Shared gstrGeneralID As String = "ID"
@@ -324,6 +324,8 @@ Public Class OpenNIS
             With tbl
                 If StrComp(.SourceTable, TableName, CompareMethod.Text) = 0 And StrComp(.SourceField, FieldName, CompareMethod.Text) = 0 Then
                     GetField = tbl
+                    ' The returned field is not released; the caller uses it.
+                    tbl = Nothing
                     GoTo nextpart
                 End If
             End With

@@ -24,8 +24,8 @@ Public Class RunningObjectTable
         ' RevokeActiveObject needs, and Dispose only undoes the registration when it is nonzero.
         RegisterActiveObject(meobject, Me.myguid, 0, Me.instance)
         ' Holds an external lock so the object stays alive while registered; Dispose releases this
-        ' lock first.
-        CoLockObjectExternal(linkobject, True, True)
+        ' lock first. Without a cookie nothing is registered and no lock is taken.
+        If Me.instance <> 0 Then CoLockObjectExternal(linkobject, True, True)
         Dim rot = RunningObjectTable.GetRunningObjTable()
 
     End Sub
@@ -84,7 +84,7 @@ Public Class RunningObjectTable
                 mapwinGeomediaApp = Nothing
             Next
         End If
-        oGmApps.Clear()
+        If oGmApps IsNot Nothing Then oGmApps.Clear()
 
         Return (mapwinGeomediaApp)
     End Function

@@ -65,6 +65,7 @@ Public Class TekOkLink
                 anleggstypeid = rs.GetInteger(2)
                 morpostid = rs.GetInteger(3)
             End If
+            rs.Close()
         End If
     End Sub
 
@@ -126,8 +127,8 @@ Public Class TekOkLink
     ''' </summary>
     Public Shared Function GetSelectedObjects(ByVal conn As Connection) As Generic.List(Of Integer)
         ' Collects the selected IDs from all four geometry tables. Each ID is tried against the
-        ' tables in GeografiTabeller order, and the loop stops at the first result that is not
-        ' negative. One connection serves the whole loop and is closed at the end.
+        ' tables where it is selected, in GeografiTabeller order, and the loop stops at the first
+        ' table with a link row for it. One connection serves the whole loop and is closed at the end.
         Dim searchsGADI As New Generic.List(Of Integer)
         Dim connTekOk As OleDbConnection
         Dim result As New Generic.List(Of Integer)
@@ -137,8 +138,9 @@ Public Class TekOkLink
         For Each gisid As Integer In searchsGADI
             Dim anleggsdelerid As Integer
             For Each tabelnavn As String In GeografiTabeller
+                If Not OpenNIS.GetSelectedObjects(tabelnavn, "ID").Contains(CStr(gisid)) Then Continue For
                 anleggsdelerid = AnleggsdelerIDFromGISID(connTekOk, tabelnavn, gisid)
-                If anleggsdelerid >= 0 Then
+                If anleggsdelerid > 0 Then
                     result.Add(anleggsdelerid)
                     Exit For
                 End If

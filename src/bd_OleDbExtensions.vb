@@ -82,6 +82,7 @@ Public Module OleDbExtensions
             rs.Read()
             Return rs
         Else
+            If rs IsNot Nothing Then rs.Close()
             Return Nothing
         End If
 
@@ -131,12 +132,14 @@ Public Module OleDbExtensions
 
             sqlpart = sqlpart.Substring(0, posstartfrom)
             'order by skal ikke være med i sqlcount
-            Dim posstartorderby As Integer = sqlcount.IndexOf(" order by ")
+            Dim posstartorderby As Integer = sqlcount.ToLower.IndexOf(" order by ")
             If posstartorderby >= 0 Then sqlcount = sqlcount.Substring(0, posstartorderby)
 
             If sqlpart.ToLower.IndexOf("distinct") >= 0 Then
-                Dim rs As OleDbDataReader = ExecuteReader(cnn, query)
-                Return NumberOfRecords(rs)
+                Dim rs As OleDbDataReader = ExecuteReader(cnn, query, queryparameters)
+                Dim cnt As Integer = NumberOfRecords(rs)
+                rs.Close()
+                Return cnt
             Else
                 Dim s As String = ExecuteScalar(cnn, sqlcount, queryparameters)
                 If s <> "" And IsNumeric(s) Then Return CInt(s)
@@ -152,6 +155,7 @@ Public Module OleDbExtensions
     Public Function CopyRecord(cnn As OleDbConnection, tablename As String, sourceid As Integer, destinationid As Integer, idfieldname As String) As Boolean
         If cnn.State = ConnectionState.Closed Then cnn.Open()
         Dim rs As OleDbDataReader = ExecuteSingle(cnn, "select * from " & tablename & " where " & idfieldname & "=" & sourceid)
+        If rs Is Nothing Then Return False
         Dim fieldnames(rs.FieldCount - 1) As String
         For i As Integer = 0 To rs.FieldCount - 1
             fieldnames(i) = rs.GetName(i)
@@ -169,7 +173,7 @@ Public Module OleDbExtensions
     Public Function CopyFields(cnn As OleDbConnection, sourcetablename As String, sourceidfieldname As String, sourceid As Integer, destinationtablename As String, destinationidfieldname As String, destinationid As Integer, ParamArray fieldnames() As String) As Boolean
         Dim setstr As String = ""
         Dim columnindex As Integer
-        Dim isstring As Boolean
+        Dim values As New Generic.List(Of Object)
 
         If cnn.State = ConnectionState.Closed Then cnn.Open()
 
@@ -178,26 +182,26 @@ Public Module OleDbExtensions
             Try
                 columnindex = rs.GetOrdinal(fieldname)
                 If Not IsDBNull(rs.Item(columnindex)) AndAlso rs.GetName(columnindex) <> sourceidfieldname Then
-                    isstring = (rs.GetFieldType(columnindex) Is GetType(String))
                     If setstr.Length > 0 Then setstr &= ","
-                    setstr &= rs.GetName(columnindex) & "="
-                    If isstring Then setstr &= "'"
-                    If isstring Then
-                        ' Embedded quotes are doubled, so O'Neil is written as 'O''Neil'.
-                        setstr &= GetStr(rs, columnindex).Replace("'", "''")
-                    Else
-                        setstr &= GetStr(rs, columnindex)
-                    End If
-                    If isstring Then setstr &= "'"
+                    ' Each value goes in as a ? parameter, so text, dates and decimals keep their type.
+                    setstr &= rs.GetName(columnindex) & "=?"
+                    values.Add(rs.Item(columnindex))
                 End If
             Catch ex As Exception
+                If rs IsNot Nothing Then rs.Close()
                 Return False
             End Try
         Next
+        ' Closed before the update runs on the same connection.
+        If rs IsNot Nothing Then rs.Close()
         If setstr.Length > 0 Then
             Dim sql = "Update " & destinationtablename & " Set " & setstr & " where " & destinationidfieldname & "=" & destinationid
             Try
-                ExecuteNonQuery(cnn, sql)
+                Dim command As New OleDbCommand(sql, cnn)
+                For Each value In values
+                    command.Parameters.AddWithValue("?", value)
+                Next
+                command.ExecuteNonQuery()
                 Return True
             Catch ex As Exception
                 Return False
@@ -309,8 +313,8 @@ Public Module OleDbExtensions
                     Dim data() As Byte = DirectCast(therow(ordinal), Byte())
                     Dim aBitmap As System.Drawing.Bitmap      ' The Bitmap
                     Dim aMemStream As New MemoryStream(data)
+                    ' The stream stays open: GDI+ reads from it for as long as the bitmap lives.
                     aBitmap = New System.Drawing.Bitmap(aMemStream)
-                    aMemStream.Close()
                     Return aBitmap
                 Catch ex As Exception
                     Return defaultvalue
@@ -460,6 +464,8 @@ Public Module OleDbExtensions
         Dim aBitmap As New System.Drawing.Bitmap(img)
         aBitmap.Save(aMemStream, ImageFormat.Jpeg)
         Dim aByteArray() As Byte = aMemStream.ToArray
+        aBitmap.Dispose()
+        aMemStream.Dispose()
         Return aByteArray
     End Function
 

@@ -14,7 +14,7 @@ Public Class clsOpenNIS
             If StrComp(Right(ConnectionString, 4), ".udl", vbTextCompare) = 0 Then
                 ConnectionString = "File Name=" & ConnectionString
             ElseIf StrComp(Right(ConnectionString, 4), ".dsn", vbTextCompare) = 0 Then
-                ConnectionString = "File Name=" & ConnectionString
+                ConnectionString = "FILEDSN=" & ConnectionString
             ElseIf StrComp(Right(ConnectionString, 4), ".mdb", vbTextCompare) = 0 Then
                 ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & ConnectionString
             End If
@@ -35,7 +35,11 @@ Public Class clsOpenNIS
             Else
                 ' Both values are cleared and the font path is set only after a successful open,
                 ' so a failed open cannot match the check above on a later call, and that call
-                ' tries again.
+                ' tries again. A connection still open on another connection string is closed first,
+                ' so that Open_ADO_Db opens the requested database; one open on this string is kept.
+                If StrComp(ConnectionString, gstrConnectionString, vbTextCompare) <> 0 And (Not gADOConn Is Nothing) Then
+                    If gADOConn.State <> ADODB.ObjectStateEnum.adStateClosed Then gADOConn.Close()
+                End If
                 gstrConnectionString = ""
                 gstrFontPath = ""
                 Open_Base = -1
@@ -67,7 +71,8 @@ Afslutt:
         End If
 
         Open_ADO_Db = False
-        ' A connection that is not closed is left as it is and counts as success.
+        ' A connection that is not closed is left as it is and counts as success: Open_Base has
+        ' closed one that was open on another connection string.
         If gADOConn.State = ADODB.ObjectStateEnum.adStateClosed Then
             On Error GoTo OpenErr
             gADOConn.Open(gstrConnectionString)

@@ -117,6 +117,13 @@ Public Class ApplicationTests
     End Sub
 
     <Fact>
+    Public Sub RunningGeoMediaIsNothingWhenTheRunningObjectTableCannotBeRead()
+        ' ole32 is not on this machine, so the running object table cannot be listed.
+        Assert.Null(RunningObjectTable.GetGeomediaInstances())
+        Assert.Null(RunningObjectTable.GetGeomediaProcess())
+    End Sub
+
+    <Fact>
     Public Sub DocumentAccessorsGiveTheHostsObjectsOrNothing()
         Dim h As New Host
         Dim doc = h.App.Document

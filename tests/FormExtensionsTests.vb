@@ -71,6 +71,9 @@ Public Class FormExtensionsTests
             SetFormPosition(form, "Skjema,-99999,0,300,200")
             Assert.Equal(FormWindowState.Normal, form.WindowState)
             Assert.Equal(New Drawing.Rectangle(10, 20, 300, 200), form.Bounds)
+            ' Saved on a monitor that is gone: beyond the desktop's right edge.
+            SetFormPosition(form, "Skjema,99999,0,300,200")
+            Assert.Equal(New Drawing.Rectangle(10, 20, 300, 200), form.Bounds)
             form.WindowState = FormWindowState.Maximized
             SetFormPosition(form, "Skjema,10")
             Assert.Equal(FormWindowState.Normal, form.WindowState)

@@ -21,6 +21,12 @@ Public Class OpenBaseTests
         Assert.Same(conn, nis.ADO_Connection)
         Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & mdb, nis.ConnectionString)
 
+        ' Another database is opened in place of the open one.
+        Dim other = IO.Path.ChangeExtension(h.DbFile, ".2.mdb")
+        IO.File.Copy(h.DbFile, other)
+        Assert.Equal(0, nis.Open_Base(other, "fonts"))
+        Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & other, nis.ADO_Connection.ConnectionString)
+
         ' Close_Base drops the editors; the ADO connection stays open.
         nis.mobjNisComponentEditor = New openNisComponentEditor
         nis.Close_Base()
@@ -37,6 +43,9 @@ Public Class OpenBaseTests
             Assert.Equal(-1, nis.Open_Base(missing, ""))
             Assert.Equal(2, ui.Messages.Count)
             Assert.StartsWith("clsOpenNIS.Open_ADO_Db: Feil ved åpning av databasen : Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & missing & vbNewLine & "Feil         : ", ui.Messages(1))
+            ' A file DSN is named by its own keyword.
+            nis.Open_Base(IO.Path.ChangeExtension(missing, ".dsn"), "")
+            Assert.Equal("FILEDSN=" & IO.Path.ChangeExtension(missing, ".dsn"), nis.ConnectionString)
         End Using
         Assert.Equal("", nis.FontPath)
     End Sub

@@ -93,6 +93,11 @@ Public Class OpenNISTests
         Assert.Equal("C", rs.GetString("Navn"))
         Assert.Equal("Navn", OpenNIS.GetField(rs, "navn", "gnis_knutepunkt").Name)
         Assert.Null(OpenNIS.GetField(rs, "Navn", "GNIS_Trase"))
+
+        ' EnergyUtils' union of a table queried in chunks of ids holds each row once.
+        Dim union = GetType(EnergyUtils).GetMethod("CreateUnionRecordset", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        rs = union.Invoke(New EnergyUtils, New Object() {2, Nothing, h.Connection, "GNIS_Knutepunkt", "1,2,3", "ID", False})
+        Assert.Equal(3, rs.RecordCount)
     End Sub
 
     <Fact>

@@ -212,7 +212,7 @@ Err_:
 
 #Region " Class setup and shutdown "
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
 
         On Error GoTo Err_
 
@@ -223,7 +223,7 @@ Err_:
         mLastContainer = 0
 
         ' mobjDB is taken from the shared MapElConnection when the class is set up.
-        mobjDB = CType(OpenNIS.MapElConnection, Intergraph.GeoMedia.PClient.DGMConnection).Database
+        mobjDB = OpenNIS.MapElConnection.Database
         mlConsumerCatalogID = 0
         mlUnknownCatalogID = 0
         mlMapAnleggID = 0
@@ -235,7 +235,7 @@ Err_:
         GoTo Exit_
     End Sub
 
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         Gardeto.WinMap.Felles.modUtilGM.NOFinalReleaseComObject(mobjDB)
         Gardeto.WinMap.Felles.modUtilGM.NOFinalReleaseComObject(mTraceLinkRS)
         mobjDB = Nothing
@@ -246,11 +246,11 @@ Err_:
 
     Public Sub New()
         MyBase.New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
     Protected Overrides Sub Finalize()
-        Class_Terminate_Renamed()
+        Class_Terminate()
         MyBase.Finalize()
     End Sub
 
@@ -264,8 +264,8 @@ Err_:
 
         ' Disconnect comes before Connect. If Disconnect fails, Connect is not tried and the error
         ' is shown.
-        CType(OpenNIS.MapElConnection, Intergraph.GeoMedia.PClient.DGMConnection).Disconnect()
-        CType(OpenNIS.MapElConnection, Intergraph.GeoMedia.PClient.DGMConnection).Connect()
+        OpenNIS.MapElConnection.Disconnect()
+        OpenNIS.MapElConnection.Connect()
 
 Exit_:
         Exit Sub
@@ -364,7 +364,7 @@ Err_Open:
             Return mTraceLinkRS
         End Get
         Set(ByVal Value As Intergraph.GeoMedia.PClient.GRecordset)
-            ' The recordset stored here is released by Class_Terminate_Renamed.
+            ' The recordset stored here is released by Class_Terminate.
             mTraceLinkRS = Value
         End Set
     End Property
@@ -452,7 +452,7 @@ Err_Open:
         Dim strTable As String
         Dim strSelect As String
 
-        objDatabase = CType(objConn, Intergraph.GeoMedia.PClient.DGMConnection).Database
+        objDatabase = objConn.Database
         DisableModificationLog(objConn)
         bLogDisabled = True
 
@@ -470,7 +470,7 @@ Err_Open:
             ' The GAliasTable rows with TableType GModifications and GModifiedTables give the
             ' names of the log table and the modified-tables table. If either row is missing, that
             ' name stays empty.
-            rs = objDatabase.OpenRecordset("GAliasTable", CShort(4), CShort(4))
+            rs = objDatabase.OpenRecordset("GAliasTable", Intergraph.GeoMedia.PClient.GConstants.gdbOpenSnapshot, CShort(4))
             On Error GoTo Err_
             strTable = "Leser modification log tabeller "
             Do Until rs.EOF
@@ -493,7 +493,7 @@ Err_Open:
                 On Error GoTo Err_Open
                 strSelect = "Select * from " & mstrModifiedTables & " where TableName = '" & OpenNIS.CascadeObjectTableName & "'"
 
-                rs = objDatabase.OpenRecordset(strSelect, CShort(2))
+                rs = objDatabase.OpenRecordset(strSelect, Intergraph.GeoMedia.PClient.GConstants.gdbOpenDynaset)
                 On Error GoTo Err_
                 If Not rs.EOF Then Exit Do
 
@@ -515,7 +515,7 @@ Err_Open:
 
         End If
         Gardeto.WinMap.Felles.modUtilGM.NOReleaseComObject(rs)
-        rs = objDatabase.OpenRecordset(mstrModificationLog, CShort(2))
+        rs = objDatabase.OpenRecordset(mstrModificationLog, Intergraph.GeoMedia.PClient.GConstants.gdbOpenDynaset)
         
         strTable = "Ny post for NDS_OBJEKT i modification log: "
         rs.AddNew()
@@ -559,9 +559,8 @@ Err_Open:
     Public Sub FakeTraceUpdate(ByRef lGisId As Integer, ByRef objConn As Intergraph.GeoMedia.PClient.Connection, Optional ByRef lUpdateType As Integer = 1)
         On Error GoTo Err_
         Dim rs As Intergraph.GeoMedia.PClient.GRecordset
-        Dim l As Integer = 0
+        Dim lType As Integer = 0
         Dim strTable As String
-        Dim strValue As String
         Dim strSql As String
         System.Windows.Forms.Application.DoEvents()
         strSql = OpenNIS.gstrGeneralID & "=" & CStr(lGisId)
@@ -569,12 +568,12 @@ Err_Open:
 
         If Not rs.EOF Then
             rs.Edit()
-            l = Gardeto.WinMap.Felles.GeoMediaExtensions.GetInteger(rs, "TYPE", 0)
+            lType = Gardeto.WinMap.Felles.GeoMediaExtensions.GetInteger(rs, "TYPE", 0)
             ' TYPE is set to 0 and back to its read value, so the trace row counts as edited
             ' without changing. Traces have no pending id: a trace that is not found is simply
             ' skipped.
             Gardeto.WinMap.Felles.GeoMediaExtensions.SetValue(rs, "TYPE", 0, True)
-            Gardeto.WinMap.Felles.GeoMediaExtensions.SetValue(rs, "TYPE", l, True)
+            Gardeto.WinMap.Felles.GeoMediaExtensions.SetValue(rs, "TYPE", lType, True)
             rs.Update()
 
         End If
@@ -616,7 +615,7 @@ Err_:
         End If
         rsStedOmtale.Close()
 
-        objDB = CType(objConn, Intergraph.GeoMedia.PClient.DGMConnection).Database
+        objDB = objConn.Database
         ' The place record and the cable record are touched in one transaction. Any error jumps to
         ' Exit_, which rolls back while bInTrans is still True.
         objDB.BeginTrans()

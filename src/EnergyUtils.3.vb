@@ -42,7 +42,7 @@ Partial Public Class EnergyUtils
 
 
         On Error GoTo H_Err
-        objGDb = CType(objConn.Database, PClient.GDatabase)
+        objGDb = objConn.Database
         strSelect = "KAB_ID = " & lObjectId
         strObject = "Open strSelect"
         On Error GoTo ERR_OPEN
@@ -64,8 +64,7 @@ Partial Public Class EnergyUtils
 
         bTrans = True
         If mLastContainer <> 0 Then
-            ' Err_OPEN and ERR_OPEN are the same label, since Visual Basic labels ignore case.
-            On Error GoTo Err_OPEN
+            On Error GoTo ERR_OPEN
             objRs = CreateTableRS(objConn, CascadeAdmTableName(), "STED_NR=" & mLastContainer)
             On Error GoTo H_Err
             strObject = "Leser forrige  i NDR_ADM_DATA tabellen "
@@ -82,7 +81,7 @@ Partial Public Class EnergyUtils
             objRs.Close()
         End If
 
-        On Error GoTo Err_OPEN
+        On Error GoTo ERR_OPEN
         objRs = CreateTableRS(objConn, CascadeAdmTableName(), "STED_NR=" & lBrunrNr)
         On Error GoTo H_Err
         strObject = "Leser NDR_ADM_DATA  tabellen "
@@ -133,7 +132,7 @@ End Sub
 
         On Error GoTo H_Err
 
-        ocnMapelWin = CType(MapElConnection.Database, PClient.GDatabase)
+        ocnMapelWin = MapElConnection.Database
         objExecuteSQL = CType(ocnMapelWin.GetExtension("ExecuteSQL"), ExecuteSQL)
         objExecuteSQL.SQL = strSQLCommand
         objExecuteSQL.Execute()
@@ -236,7 +235,7 @@ H_ERR:
         bTrans = False
 
         Lyktes = False
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -305,7 +304,7 @@ H_Err:
         SaveTekokPointLinkEx2 = False
 
         bTrans = False
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -380,7 +379,7 @@ H_Err:
         SaveTekokTextLinkEx2 = False
 
         bTrans = False
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -440,7 +439,6 @@ H_Err:
         Dim strTekst As String
         Dim Gisid As PClient.GField
         Dim tekokID As PClient.GField
-        Dim rs0 As PClient.GRecordset = Nothing
         Dim rs As PClient.GRecordset
         Dim ds As GDatabase
 
@@ -453,7 +451,7 @@ H_Err:
         bTrans = False
         strTekst = "Start"
 
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -485,7 +483,6 @@ Err_:
         End If
         NOFinalReleaseComObject(Gisid)
         NOFinalReleaseComObject(tekokID)
-        NOFinalReleaseComObject(rs0)
         NOFinalReleaseComObject(rs)
         NOReleaseComObject(ds)
         Exit Sub
@@ -505,7 +502,6 @@ H_Err:
         Dim strTekst As String
         Dim Gisid As PClient.GField
         Dim tekokID As PClient.GField
-        Dim rs0 As PClient.GRecordset = Nothing
         Dim rs As PClient.GRecordset
         Dim ds As GDatabase
 
@@ -518,7 +514,7 @@ H_Err:
         bTrans = False
         strTekst = "Start"
 
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -550,7 +546,6 @@ Err_:
         End If
         NOFinalReleaseComObject(Gisid)
         NOFinalReleaseComObject(tekokID)
-        NOFinalReleaseComObject(rs0)
         NOFinalReleaseComObject(rs)
         NOReleaseComObject(ds)
         Exit Sub
@@ -571,7 +566,6 @@ H_Err:
         Dim FrammeID As PClient.GField
         Dim MapBaseId As PClient.GField
         Dim tekokID As PClient.GField
-        Dim rs0 As PClient.GRecordset = Nothing
         Dim rs As PClient.GRecordset
         Dim ds As GDatabase
         Dim Lyktes As Boolean
@@ -587,7 +581,7 @@ H_Err:
         bTrans = False
         strTekst = "Start"
 
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Lagrer linken "
         ds.BeginTrans()
         bTrans = True
@@ -627,7 +621,6 @@ Err_:
         NOFinalReleaseComObject(MapBaseId)
         NOFinalReleaseComObject(Gisid)
         NOFinalReleaseComObject(tekokID)
-        NOFinalReleaseComObject(rs0)
         NOFinalReleaseComObject(rs)
         NOReleaseComObject(ds)
         Return Lyktes
@@ -648,9 +641,7 @@ H_Err:
         Dim Gisid As PClient.GField
         Dim tekokID As PClient.GField
         Dim WM3CABLEID As PClient.GField
-        Dim rs0 As PClient.GRecordset = Nothing
         Dim rs As PClient.GRecordset = Nothing
-        Dim FieldA As PClient.GField
         Dim ds As GDatabase
 
 
@@ -659,10 +650,9 @@ H_Err:
         Gisid = Nothing
         tekokID = Nothing
         WM3CABLEID = Nothing
-        FieldA = Nothing
         strTekst = "Start"
         bTrans = False
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         strTekst = "Base åpnet OK"
         ds.BeginTrans()
         bTrans = True
@@ -708,8 +698,6 @@ Err_:
         NOFinalReleaseComObject(Gisid)
         NOFinalReleaseComObject(tekokID)
         NOFinalReleaseComObject(WM3CABLEID)
-        NOFinalReleaseComObject(rs0)
-        NOFinalReleaseComObject(FieldA)
         NOFinalReleaseComObject(rs)
         NOReleaseComObject(ds)
         Exit Sub
@@ -733,9 +721,7 @@ H_Err:
         Dim MapBaseId As PClient.GField
         Dim tekokID As PClient.GField
         Dim WM3CABLEID As PClient.GField
-        Dim rs0 As PClient.GRecordset = Nothing
         Dim rs As PClient.GRecordset
-        Dim FieldA As PClient.GField
         Dim ds As GDatabase
         Dim Lyktes As Boolean
 
@@ -747,9 +733,8 @@ H_Err:
         FrammeID = Nothing
         tekokID = Nothing
         WM3CABLEID = Nothing
-        FieldA = Nothing
         strTekst = "Start"
-        ds = CType(Conn.Database, PClient.GDatabase)
+        ds = Conn.Database
         bTrans = False
         Lyktes = False
         strTekst = "Base åpnet OK"
@@ -802,8 +787,6 @@ Err_:
         NOFinalReleaseComObject(WM3CABLEID)
         NOFinalReleaseComObject(FrammeID)
         NOFinalReleaseComObject(MapBaseId)
-        NOFinalReleaseComObject(rs0)
-        NOFinalReleaseComObject(FieldA)
         NOFinalReleaseComObject(rs)
         NOReleaseComObject(ds)
         Return Lyktes

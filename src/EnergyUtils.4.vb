@@ -236,7 +236,7 @@ GetError:
         lError = " 3"
 
         ' Only the current, first record is read.
-        lObjekt_ID = StringUtilities.ToInt(GetInteger(rs, OpenNIS.gstrObject_ID, 0))
+        lObjekt_ID = GetInteger(rs, OpenNIS.gstrObject_ID, 0)
         GetTekOkObjectIdFromCableId = lObjekt_ID
 
         rs.Close()
@@ -491,7 +491,7 @@ ReleaseComObj:
         If rs.BOF = True And rs.EOF = True Then
             GetTekOkTypeFromCableId = 0
         Else
-            GetTekOkTypeFromCableId = StringUtilities.ToInt(GetInteger(rs, "AnleggsdeltyperID", 0))
+            GetTekOkTypeFromCableId = GetInteger(rs, "AnleggsdeltyperID", 0)
         End If
 
         GoTo ReleaseComObj
@@ -531,7 +531,7 @@ ReleaseComObj:
             If rs.BOF = True And rs.EOF = True Then
                 GetTekOkTypeFromPointId = 0
             Else
-                GetTekOkTypeFromPointId = StringUtilities.ToInt(GetInteger(rs, "AnleggsdeltyperID", 0))
+                GetTekOkTypeFromPointId = GetInteger(rs, "AnleggsdeltyperID", 0)
             End If
         End If
 
@@ -560,7 +560,7 @@ ReleaseComObj:
         If rs.BOF = True And rs.EOF = True Then
             GetTekOkTypeFromObjectId = 0
         Else
-            GetTekOkTypeFromObjectId = StringUtilities.ToInt(GetInteger(rs, "AnleggsdeltyperID", 0))
+            GetTekOkTypeFromObjectId = GetInteger(rs, "AnleggsdeltyperID", 0)
         End If
 
         GoTo ReleaseComObj
@@ -592,7 +592,7 @@ ReleaseComObj:
         If rs.BOF = True And rs.EOF = True Then
             GetTekOkTypeAndNameFromObjectId = 0
         Else
-            GetTekOkTypeAndNameFromObjectId = StringUtilities.ToInt(GetInteger(rs, "AnleggsdeltyperID", 0))
+            GetTekOkTypeAndNameFromObjectId = GetInteger(rs, "AnleggsdeltyperID", 0)
             strName = GetString(rs, "Komponentnavn", "")
             ' The function's own return value, just assigned, is used here as the type ID to look
             ' up the type text.
@@ -629,7 +629,7 @@ ReleaseComObj:
         If rs.BOF = True And rs.EOF = True Then
             GetTekokBuildingFromTrafo = 0
         Else
-            GetTekokBuildingFromTrafo = StringUtilities.ToInt(GetInteger(rs, OpenNIS.gstrGeneralID, 0))
+            GetTekokBuildingFromTrafo = GetInteger(rs, OpenNIS.gstrGeneralID, 0)
         End If
 
         GoTo ReleaseComObj
@@ -662,7 +662,7 @@ ReleaseComObj:
         If rs.BOF = True And rs.EOF = True Then
             GetTekokTrafoFromBuilding = 0
         Else
-            GetTekokTrafoFromBuilding = StringUtilities.ToInt(GetInteger(rs, OpenNIS.gstrGeneralID, 0))
+            GetTekokTrafoFromBuilding = GetInteger(rs, OpenNIS.gstrGeneralID, 0)
         End If
 
         GoTo ReleaseComObj
@@ -748,7 +748,7 @@ ReleaseComObj:
     ''' </summary>
     Public Function GetTekOkAnleggNameFromPointId(ByVal lGIS_Id As Integer) As String
 
-        Dim lError As Integer, lObjekt_ID As Integer, lAnlegg_ID As Integer
+        Dim lObjekt_ID As Integer
 
 
         On Error GoTo GetError
@@ -766,8 +766,6 @@ GetError:
     ''' the later call fails. AnleggName is filled ByRef by that call.
     ''' </summary>
     Public Function GetTekOkAnleggNameAndTypeFromPointId(ByVal lGIS_Id As Integer, ByRef AnleggType As String, ByRef lAnlegg_ID As Integer) As String
-        Dim lError As Integer, lObjekt_ID As Integer
-
         Dim AnleggName As String = ""
 
 
@@ -784,8 +782,6 @@ GetError:
 
     End Function
     Public Function GetTekOkAnleggNameAndTypeFromCableId(ByVal lGIS_Id As Integer, ByRef AnleggType As String, ByRef lAnlegg_ID As Integer) As String
-        Dim lError As Integer, lObjekt_ID As Integer
-
         Dim AnleggName As String = ""
 
 
@@ -802,8 +798,6 @@ GetError:
 
     End Function
     Public Function GetTekOkAnleggNameAndTypeFromTraceId(ByVal lGIS_Id As Integer, ByRef AnleggType As String, ByRef lAnlegg_ID As Integer) As String
-        Dim lError As Integer, lObjekt_ID As Integer
-
         Dim AnleggName As String = ""
 
 
@@ -820,8 +814,6 @@ GetError:
 
     End Function
     Public Function GetTekOkAnleggNameAndTypeFromSectionCableId(ByVal lGIS_Id As Integer, ByRef AnleggType As String, ByRef lAnlegg_ID As Integer) As String
-        Dim lError As Integer, lObjekt_ID As Integer
-
         Dim AnleggName As String = ""
 
 
@@ -840,7 +832,7 @@ GetError:
 
     Public Function GetTekOkAnleggNameFromCableId(ByVal lGIS_Id As Integer) As String
 
-        Dim lError As Integer, lObjekt_ID As Integer
+        Dim lObjekt_ID As Integer
 
 
         On Error GoTo GetError
@@ -856,7 +848,7 @@ GetError:
     End Function
     Public Function GetTekOkAnleggNameFromTraceId(ByVal lGIS_Id As Integer) As String
 
-        Dim lError As Integer, lObjekt_ID As Integer
+        Dim lObjekt_ID As Integer
 
 
         On Error GoTo GetError
@@ -874,7 +866,7 @@ GetError:
     End Function
     Public Function GetTekOkAnleggNameFromSectionCableId(ByVal lGIS_Id As Integer) As String
 
-        Dim lError As Integer, lObjekt_ID As Integer
+        Dim lObjekt_ID As Integer
 
 
         On Error GoTo GetError
@@ -909,7 +901,7 @@ GetError:
         If rs.BOF = True And rs.EOF = True Then
             GetTekOkNameFromObjectId = ""
         Else
-            GetTekOkNameFromObjectId = StringUtilities.ToStr(GetString(rs, "Komponentnavn", ""))
+            GetTekOkNameFromObjectId = GetString(rs, "Komponentnavn", "")
         End If
 
         GoTo ReleaseComObj

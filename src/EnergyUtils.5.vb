@@ -29,7 +29,7 @@ Partial Public Class EnergyUtils
         If pRs.BOF And pRs.EOF Then
             GetTekOkNameFromSectionCableId = ""
         Else
-            GetTekOkNameFromSectionCableId = pRs.GetString("Komponentnavn", "").ToStr
+            GetTekOkNameFromSectionCableId = pRs.GetString("Komponentnavn", "")
         End If
 
 ExitSub:
@@ -83,7 +83,7 @@ ErrorHandler:
         If pRs.BOF And pRs.EOF Then
             GetTekOkCountFromObjectId = 0
         Else
-            GetTekOkCountFromObjectId = pRs.GetInteger("Antall", 0).ToInt
+            GetTekOkCountFromObjectId = pRs.GetInteger("Antall", 0)
         End If
 ExitSub:
         NOFinalReleaseComObject(pRs)
@@ -114,7 +114,7 @@ ErrorHandler:
             GoTo ExitSub
         End If
 
-        lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0).ToInt
+        lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0)
 
         GetTekOkObjectIdFromPointId = lTekOkNumber
 
@@ -148,7 +148,7 @@ ErrorHandler:
             GoTo ExitSub
         End If
 
-        lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0).ToInt
+        lTekOkNumber = pRs.GetInteger(gstrObject_ID, 0)
 
         GetTekOkObjectIdFromSectionId = lTekOkNumber
 
@@ -168,11 +168,10 @@ ErrorHandler:
         Dim objColl As New Collection
         Dim pRs As PClient.GRecordset
         Dim strSql As String
-        Dim j As Int32
         Dim i As Int32
         Dim lTekOkNumber As Int32
         Dim sTekOkName As String
-        Dim strTmp As String
+        Dim strField As String
 
         On Error GoTo ErrorHandler
 
@@ -195,19 +194,15 @@ ErrorHandler:
 
         pRs.Close()
 
-        j = 15
         mlNoCablesInTrace = objColl.Count
 
         If objColl.Count = 1 Or iSelect = 1 Or iSelect = 3 Or iSelect = 4 Then
-            j = 18
             lTekOkNumber = objColl.Item(1)
         Else
-            j = 20
             ' Clear first so that entries from an earlier call do not stay in the list.
             mfrmSelectCable.ClearListbox()
             For i = 1 To objColl.Count
-                j = 25
-                strTmp = "Komponentnavn"
+                strField = "Komponentnavn"
                 strSql = "ID=" & objColl.Item(i)
                 NOFinalReleaseComObject(pRs)
                 pRs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strSql)
@@ -216,26 +211,21 @@ ErrorHandler:
                 Else
                     ' An empty Komponentnavn falls back to the object id, so every entry has
                     ' readable text.
-                    If pRs.GetString(strTmp, "") <> "" Then
-                        sTekOkName = pRs.GetString(strTmp, "")
+                    If pRs.GetString(strField, "") <> "" Then
+                        sTekOkName = pRs.GetString(strField, "")
                     Else
                         sTekOkName = CStr(objColl.Item(i))
                     End If
                 End If
                 ' A lone space counts as blank as well and is also replaced by the object id.
                 If sTekOkName = "" Or sTekOkName = " " Then
-                    j = 45
                     sTekOkName = objColl.Item(i)
                 End If
-                j = 30
                 mfrmSelectCable.AddItem(sTekOkName, objColl.Item(i))
             Next i
-            j = 32
             mfrmSelectCable.ShowDialog()
             ' The result is whatever the form holds in mlSelectedCableId once the dialog closes.
             lTekOkNumber = mfrmSelectCable.mlSelectedCableId
-
-            j = 35
         End If
 
         GetTekOkObjectIdFromContainerId = lTekOkNumber
@@ -354,7 +344,6 @@ ErrorHandler2:
     ''' GetTraceIdFromTekOkObjectIdAll returns all of them.
     ''' </summary>
     Public Function GetTraceIdFromTekOkObjectId(ByVal lObject_Id As Int32) As Int32
-        Dim objColl As New Collection
         Dim pRs As PClient.GRecordset
         Dim strSql As String
 
@@ -496,12 +485,10 @@ ErrorHandler:
         Dim strSql As String
 
         Dim iStep As Int32
-        Dim iOK As Int32
 
         On Error GoTo ErrorHandler
         iStep = 2
         GetTekOkIdFromName = 0
-        iOK = 0
         iStep = 4
         strSql = "AnleggsdeltyperID = " & CompType & " and Komponentnavn = '" & Replace(Name, "'", "''") & "'"
         iStep = 5

@@ -119,7 +119,6 @@ err_:
         'Dette for å få med seg 'ID'
         Dim rs As GRecordset = Nothing
         Dim strCriteria As String
-        Dim lTotPoints As Integer = 0
         Dim lPointID As Integer
         Dim lTotCount As Integer = 0
         GetAllPointIdFromTekOkObjectID = 0
@@ -168,7 +167,6 @@ err_:
         'Dette for å få med seg 'ID'
         Dim rs As GRecordset = Nothing
         Dim strCriteria As String
-        Dim lTotPoints As Integer = 0
         Dim lCableID As Integer
         Dim lTotCount As Integer = 0
         GetAllCableIdFromTekOkObjectID = 0
@@ -200,24 +198,21 @@ err_:
         GoTo evt_
     End Function
     ''' <summary>
-    ''' Counts the Anleggsdeler rows whose KatalogerID equals lObjectId. Despite its name, lObjectId
-    ''' is used as a catalogue id here.
+    ''' Counts the Anleggsdeler rows whose KatalogerID equals lKatalogID.
     ''' </summary>
-    Public Function GetTekOkPostIDFromKatalogID(ByVal lObjectId As Integer, ByRef strID As String) As Integer
+    Public Function GetTekOkPostIDFromKatalogID(ByVal lKatalogID As Integer, ByRef strID As String) As Integer
         On Error GoTo err_
         Dim strCriteria As String
         Dim rs As GRecordset
-        Dim lTotPoles As Integer = 0
-        Dim lKatalogID As Integer
         Dim lTotCount As Integer = 0
         ' iFeil marks the step reached. It is appended to the error text, so a message ending in 8
         ' means the failure came while reading a row inside the loop.
         Dim iFeil As Integer = 2
         Dim lPostId As Integer
         GetTekOkPostIDFromKatalogID = 0
-        'Åpne Anleggsdeler med kriterie KatalogerID = lObjectId
+        'Åpne Anleggsdeler med kriterie KatalogerID = lKatalogID
         iFeil = 4
-        strCriteria = "KatalogerID =" & lObjectId
+        strCriteria = "KatalogerID =" & lKatalogID
         iFeil = 5
         rs = CreateTableRS(MapElConnection, TekOkAnleggsdeler, strCriteria)
         iFeil = 6
@@ -226,15 +221,15 @@ err_:
         If rs.EOF And rs.BOF Then
             GoTo eExit_
         End If
-        lKatalogID = rs.GetInteger(gstrGeneralID, 0)
-        strID = lKatalogID
+        lPostId = rs.GetInteger(gstrGeneralID, 0)
+        strID = lPostId
         lTotCount = 1
         rs.MoveNext()
         Do Until rs.EOF
             iFeil = 8
-            lKatalogID = rs.GetInteger(gstrGeneralID, 0)
+            lPostId = rs.GetInteger(gstrGeneralID, 0)
             iFeil = 9
-            strID = strID & "," & lKatalogID
+            strID = strID & "," & lPostId
             lTotCount = lTotCount + 1
             ' The status bar is updated for each row after the first, so the wait message shows
             ' during long lists.
@@ -257,8 +252,6 @@ err_:
         On Error GoTo err_
         Dim strCriteria As String
         Dim rs As GRecordset
-        Dim lTotPoles As Integer = 0
-        Dim lKatalogID As Integer
         Dim lTotCount As Integer = 0
         Dim iFeil As Integer
         Dim lPostId As Integer
@@ -683,9 +676,9 @@ err_:
         Dim rs As GRecordset = Nothing
         Dim strCriteria As String
 
-        ' An Integer compared with Nothing is compared with 0, so the cached value is used only
-        ' when it is nonzero. A catalogue id of 0 always leads to a new lookup.
-        If mlConsumerCatalogID <> Nothing Then
+        ' The cached value is used only when it is nonzero. A catalogue id of 0 always leads to a
+        ' new lookup.
+        If mlConsumerCatalogID <> 0 Then
             'Return the catalogid, since it is asserted already
             GetTekOkConsumerCatalogID = mlConsumerCatalogID
             GoTo eExit_

@@ -224,7 +224,7 @@ Err_Handler:
             On Error GoTo Err_Handler
             ' Only the first matching container row is used. 0 is returned when none exists or
             ' when an error occurs.
-            If rs.EOF = False Then GetContainerIdFromGISId = StringUtilities.ToInt(rs.GetInteger(OpenNIS.gstrObject_ID))
+            If rs.EOF = False Then GetContainerIdFromGISId = rs.GetInteger(OpenNIS.gstrObject_ID)
             rs.Close()
 
 Err_Handler_Exit:
@@ -275,7 +275,7 @@ Err_Handler:
         On Error GoTo Err_Open
         rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), OpenNIS.CableLinkTableName(), strWhere)
         On Error GoTo Err_Handler
-        If rs.EOF = False Then GetCableObjectIdFromTelematorId = StringUtilities.ToInt(rs.GetInteger(OpenNIS.gstrObject_ID))
+        If rs.EOF = False Then GetCableObjectIdFromTelematorId = rs.GetInteger(OpenNIS.gstrObject_ID)
         rs.Close()
 
 Err_Handler_Exit:
@@ -305,7 +305,7 @@ Err_Handler:
         On Error GoTo Err_Open
         rs = OpenNIS.CreateTableRS(OpenNIS.MapElConnection(), OpenNIS.PointLinkTableName(), strWhere)
         On Error GoTo Err_Handler
-        If rs.EOF = False Then GetPointObjectIdFromTelematorId = StringUtilities.ToInt(rs.GetInteger(OpenNIS.gstrObject_ID))
+        If rs.EOF = False Then GetPointObjectIdFromTelematorId = rs.GetInteger(OpenNIS.gstrObject_ID)
         rs.Close()
 
 Err_Handler_Exit:
@@ -361,7 +361,7 @@ Err_Handler:
 
         On Error GoTo Err_Handler
 
-        objDB = CType(CType(Conn, Intergraph.GeoMedia.PClient.DGMConnection).Database, Intergraph.GeoMedia.PClient.GDatabase)
+        objDB = Conn.Database
         objPropSet = CType(objDB.GetExtension("ExtendedPropertySet"), Intergraph.GeoMedia.PClient.ExtendedPropertySet)
         ' The flag is set on the database behind the connection, which must be a DGMConnection or
         ' the cast fails into the message box. It stays True until EnableModificationLog writes
@@ -385,7 +385,7 @@ Err_Handler:
 
         On Error GoTo Err_Handler
 
-        objDB = CType(CType(Conn, Intergraph.GeoMedia.PClient.DGMConnection).Database, Intergraph.GeoMedia.PClient.GDatabase)
+        objDB = Conn.Database
         objPropSet = CType(objDB.GetExtension("ExtendedPropertySet"), Intergraph.GeoMedia.PClient.ExtendedPropertySet)
         ' Mirrors DisableModificationLog, with the same DGMConnection requirement.
         objPropSet.SetValue("DisableModificationLogging", False)
@@ -407,7 +407,7 @@ Err_Handler:
 
         On Error GoTo Err_Handler
 
-        objDB = CType(CType(Conn, Intergraph.GeoMedia.PClient.DGMConnection).Database, Intergraph.GeoMedia.PClient.GDatabase)
+        objDB = Conn.Database
         objPropSet = CType(objDB.GetExtension("ExtendedPropertySet"), Intergraph.GeoMedia.PClient.ExtendedPropertySet)
 
         ' If the cast or the property read fails, the function returns 0, the Integer default,
@@ -464,14 +464,13 @@ Err_Handler:
         Dim objDB As Intergraph.GeoMedia.PClient.GDatabase
         Dim bTransStarted As Boolean, strError As String
         Dim rs As Intergraph.GeoMedia.PClient.GRecordset, objFields As Intergraph.GeoMedia.PClient.GFields
-        Dim FOBJECTID As Intergraph.GeoMedia.PClient.GField, FCABLEID As Intergraph.GeoMedia.PClient.GField, FIDSQL As Intergraph.GeoMedia.PClient.GField
-        Dim rs2 As Intergraph.GeoMedia.PClient.GRecordset
+        Dim FGISID As Intergraph.GeoMedia.PClient.GField, FOBJECTID As Intergraph.GeoMedia.PClient.GField, FIDSQL As Intergraph.GeoMedia.PClient.GField
 
 
+        FGISID = Nothing
         FOBJECTID = Nothing
-        FCABLEID = Nothing
         FIDSQL = Nothing
-        objDB = CType(CType(Conn, Intergraph.GeoMedia.PClient.DGMConnection).Database, Intergraph.GeoMedia.PClient.GDatabase)
+        objDB = Conn.Database
         bTransStarted = False
         strError = "Lagrer linken "
 
@@ -485,21 +484,19 @@ Err_Handler:
         If Not rs Is Nothing Then
             With rs
                 objFields = .GFields
-                ' FOBJECTID is bound to the GIS id column and FCABLEID to the object id column.
-                ' The variable names do not follow the columns.
-                FOBJECTID = objFields.Item(OpenNIS.gstrGIS_ID)
-                FCABLEID = objFields.Item(OpenNIS.gstrObject_ID)
+                FGISID = objFields.Item(OpenNIS.gstrGIS_ID)
+                FOBJECTID = objFields.Item(OpenNIS.gstrObject_ID)
                 FIDSQL = objFields.Item("IDSQL")
                 objFields = Nothing
                 ' The field handles are taken before AddNew and given values after it, so the
                 ' values land on the new row that Update writes.
                 .AddNew()
-                FOBJECTID.Value = lGISObjectId
-                FCABLEID.Value = lCascadeCableID
+                FGISID.Value = lGISObjectId
+                FOBJECTID.Value = lCascadeCableID
                 FIDSQL.Value = lIDSQL
                 .Update()
+                NOFinalReleaseComObject(FGISID)
                 NOFinalReleaseComObject(FOBJECTID)
-                NOFinalReleaseComObject(FCABLEID)
                 NOFinalReleaseComObject(FIDSQL)
                 .Close()
             End With
@@ -518,10 +515,9 @@ Err_Handler_Exit:
             objDB.Rollback()
             bTransStarted = False
         End If
+        NOFinalReleaseComObject(FGISID)
         NOFinalReleaseComObject(FOBJECTID)
-        NOFinalReleaseComObject(FCABLEID)
         NOFinalReleaseComObject(FIDSQL)
-        rs2 = Nothing
         NOFinalReleaseComObject(rs)
         NOFinalReleaseComObject(objDB)
         Exit Sub
@@ -551,20 +547,19 @@ Err_Handler:
         Dim objDB As Intergraph.GeoMedia.PClient.GDatabase
         Dim bTransStarted As Boolean, strError As String
         Dim rs As Intergraph.GeoMedia.PClient.GRecordset, objFields As Intergraph.GeoMedia.PClient.GFields
-        Dim rs2 As Intergraph.GeoMedia.PClient.GRecordset, FOBJECTID As Intergraph.GeoMedia.PClient.GField, FCABLEID As Intergraph.GeoMedia.PClient.GField, FIDSQL As Intergraph.GeoMedia.PClient.GField, FCABLE_ID As Intergraph.GeoMedia.PClient.GField
+        Dim FGISID As Intergraph.GeoMedia.PClient.GField, FOBJECTID As Intergraph.GeoMedia.PClient.GField, FIDSQL As Intergraph.GeoMedia.PClient.GField, FCABLE_ID As Intergraph.GeoMedia.PClient.GField
 
 
+        FGISID = Nothing
         FOBJECTID = Nothing
-        FCABLEID = Nothing
         FIDSQL = Nothing
         FCABLE_ID = Nothing
         rs = Nothing
-        rs2 = Nothing
 
         ' strError is moved forward at each stage, so the error message names the last stage that
         ' was reached.
         strError = "Start"
-        objDB = CType(CType(Conn, Intergraph.GeoMedia.PClient.DGMConnection).Database, Intergraph.GeoMedia.PClient.GDatabase)
+        objDB = Conn.Database
         bTransStarted = False
         strError = "Base åpnet OK"
 
@@ -578,8 +573,8 @@ Err_Handler:
         If Not rs Is Nothing Then
             With rs
                 objFields = .GFields
-                FOBJECTID = objFields.Item(OpenNIS.gstrGIS_ID)
-                FCABLEID = objFields.Item(OpenNIS.gstrObject_ID)
+                FGISID = objFields.Item(OpenNIS.gstrGIS_ID)
+                FOBJECTID = objFields.Item(OpenNIS.gstrObject_ID)
                 strError = "Mangler feltet WM3CableId?"
                 ' CABLEID and IDSQL are bound only when lIDSQL is above 0. Otherwise FCABLE_ID and
                 ' FIDSQL stay Nothing, and the row gets just the GIS id and object id.
@@ -592,8 +587,8 @@ Err_Handler:
                 objFields = Nothing
                 strError = "Legger inn data"
                 .AddNew()
-                FOBJECTID.Value = lGISObjectId
-                FCABLEID.Value = lCascadeCableID
+                FGISID.Value = lGISObjectId
+                FOBJECTID.Value = lCascadeCableID
                 ' This test has to match the one above, because the two field handles exist only
                 ' when lIDSQL is above 0.
                 If lIDSQL > 0 Then
@@ -601,8 +596,8 @@ Err_Handler:
                     FIDSQL.Value = lIDSQL
                 End If
                 .Update()
+                NOFinalReleaseComObject(FGISID)
                 NOFinalReleaseComObject(FOBJECTID)
-                NOFinalReleaseComObject(FCABLEID)
                 NOFinalReleaseComObject(FIDSQL)
                 NOFinalReleaseComObject(FCABLE_ID)
                 .Close()
@@ -624,9 +619,8 @@ Err_Handler_Exit:
             bTransStarted = False
         End If
         NOFinalReleaseComObject(rs)
-        NOFinalReleaseComObject(rs2)
+        NOFinalReleaseComObject(FGISID)
         NOFinalReleaseComObject(FOBJECTID)
-        NOFinalReleaseComObject(FCABLEID)
         NOFinalReleaseComObject(FIDSQL)
         NOFinalReleaseComObject(FCABLE_ID)
         NOReleaseComObject(objDB)

@@ -25,7 +25,7 @@ Public Module GeoMediaExtensionsNIS
         Dim objLegend As PView.Legend
 
         ' Returns Nothing when there is no application, no active window or no map view.
-        objMapWindow = CType(gobjGeoApp.ActiveWindow, GeoMedia.MapWindow)
+        objMapWindow = gobjGeoApp.ActiveWindow
         If (objMapWindow Is Nothing) Then
             Return Nothing
         End If
@@ -135,11 +135,7 @@ Public Module GeoMediaExtensionsNIS
             Return Nothing
         End If
 
-        Dim objMapWindow As GeoMedia.MapWindow = Nothing
-
-        objMapWindow = gobjGeoApp.ActiveWindow
-
-        Return objMapWindow
+        Return gobjGeoApp.ActiveWindow
     End Function
 
 
@@ -480,13 +476,13 @@ Public Module GeoMediaExtensionsNIS
     ''' </summary>
     Public Sub RefreshFeatures(ByVal ParamArray tables As String())
         Try
-            Dim objDocument As PDBPipe.QueryFolder = GetDocument().QueryFolder()
-            Dim objQueryFolders As PDBPipe.QueryFolders = objDocument.QuerySubFolders()
+            Dim objRootFolder As PDBPipe.QueryFolder = GetDocument().QueryFolder()
+            Dim objQueryFolders As PDBPipe.QueryFolders = objRootFolder.QuerySubFolders()
             Dim objQueryfolder As PDBPipe.QueryFolder = objQueryFolders.Item("Features")
             ' The folder objects are released before the loop because only the Queries
             ' collection is used after this point.
             NOReleaseComObject(objQueryFolders)
-            NOReleaseComObject(objDocument)
+            NOReleaseComObject(objRootFolder)
             Dim objQueries As PDBPipe.Queries = objQueryfolder.Queries()
             NOReleaseComObject(objQueryfolder)
             For i As Integer = 1 To objQueries.Count()
@@ -567,14 +563,14 @@ Public Module GeoMediaExtensionsNIS
     ''' <param name="distance">Distance from center point to border of square.</param>
     ''' <returns>List of string values.</returns>
     Public Function FindFeatureIds(ByVal connection As PClient.Connection, ByVal featureclass As String, ByVal idfieldname As String, ByVal x As Double, ByVal y As Double, ByVal distance As Double) As List(Of String)
-        Dim rs As PClient.GRecordset = Nothing, idlist As New List(Of String), filter As PClient.SpatialFilter, geomdummy As PBasic.PolygonGeometry
+        Dim rs As PClient.GRecordset = Nothing, idlist As New List(Of String), filter As PClient.SpatialFilter, filtergeometry As PBasic.PolygonGeometry
         filter = NOCreateComObject("GeoMedia.SpatialFilter")
         filter.Operator = 3
         ' The square extends distance on each side of (x, y). For example, x=100, y=200 and
         ' distance=5 give corners (95,195) and (105,205), a side of 10.
         filter.Geometry = SpatialFilterGeometry(x - distance, y - distance, x + distance, y + distance)
-        geomdummy = SpatialFilterGeometry(x - distance, y - distance, x + distance, y + distance)
-        CreateRecordset(Nothing, connection, featureclass, "", rs, True, False, geomdummy, False, False)
+        filtergeometry = SpatialFilterGeometry(x - distance, y - distance, x + distance, y + distance)
+        CreateRecordset(Nothing, connection, featureclass, "", rs, True, False, filtergeometry, False, False)
         ' An empty or missing result gives an empty list, never Nothing.
         If (HasData(rs)) Then
             rs.MoveFirst()
@@ -585,7 +581,7 @@ Public Module GeoMediaExtensionsNIS
         End If
         NOReleaseComObject(rs)
         NOReleaseComObject(filter)
-        NOReleaseComObject(geomdummy)
+        NOReleaseComObject(filtergeometry)
         Return idlist
     End Function
 
@@ -760,7 +756,7 @@ Public Module GeoMediaExtensionsNIS
                     ' error stops the remaining siblings at that level without a message,
                     ' while a recursive call catches its own errors.
                     objSubLegendEntry.LoadData(True)
-                    If (CType(objSubLegendEntry.DisplayEntries, PView._DGMLegendEntries).Count > 0) Then
+                    If (objSubLegendEntry.DisplayEntries.Count > 0) Then
                         LoadSubEntries(objSubLegendEntry)
                     End If
                     NOReleaseComObject(objSubLegendEntry)
@@ -845,7 +841,7 @@ Public Module GeoMediaExtensionsNIS
         GetCommandID(commandprogid, commandid, "")
         If Not commandid = -1 Then
             Dim modifier As Short = GetKeyModifier(shift, control, alt)
-            For Each accelerator As GeoMedia.Accelerator In CType(gobjGeoApp.Accelerators, GeoMedia.Accelerators)
+            For Each accelerator As GeoMedia.Accelerator In gobjGeoApp.Accelerators
                 ' An existing accelerator counts as present when its command and key match,
                 ' whatever its modifiers, and nothing is added in that case. An unknown ProgID
                 ' leaves commandid at -1 and adds nothing.
@@ -853,7 +849,7 @@ Public Module GeoMediaExtensionsNIS
                     Return
                 End If
             Next
-            CType(gobjGeoApp.Accelerators, GeoMedia.Accelerators).Add(commandid, modifier, keycode)
+            gobjGeoApp.Accelerators.Add(commandid, modifier, keycode)
         End If
     End Sub
 
@@ -867,12 +863,11 @@ Public Module GeoMediaExtensionsNIS
     Public Function GetKeyCode(ByVal keyname As String) As Integer
         Select Case keyname.ToUpper()
             Case "F11"
-                ' 122 and 123 are the System.Windows.Forms.Keys values of F11 and F12. Any
-                ' other name yields the character code of its first character, so "A" gives
-                ' 65, and an empty name makes Asc throw.
-                Return 122
+                ' Any other name yields the character code of its first character, so "A"
+                ' gives 65, and an empty name makes Asc throw.
+                Return Keys.F11
             Case "F12"
-                Return 123
+                Return Keys.F12
             Case Else
                 Return Asc(keyname)
         End Select

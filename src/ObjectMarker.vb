@@ -350,20 +350,18 @@ L2:
         geometryfieldname = GetGeometryFieldNameFromRS(rs)
         rs2 = TransformRS(GeoMediaExtensionsNIS.GetMapView, rs, geometryfieldname)
 
-        Dim recordsetFloat As Intergraph.GeoMedia.PClient.GRecordset = rs2
         Dim objGeometry As Object
 
         ' The recordset from TransformRS is walked and released, while the geometry objects stay
         ' in col for marking.
-        recordsetFloat.MoveFirst()
-        While Not recordsetFloat.EOF
+        rs2.MoveFirst()
+        While Not rs2.EOF
             objGeometry = Nothing
-            GeoMediaExtensions.GetGeometryObject(recordsetFloat, objGeometry)
+            GeoMediaExtensions.GetGeometryObject(rs2, objGeometry)
             col.Add(objGeometry)
             If Me.IsPointGeometry(objGeometry) Then markflash = 3
-            recordsetFloat.MoveNext()
+            rs2.MoveNext()
         End While
-        recordsetFloat = Nothing
         NOReleaseComObject(rs2)
         If col.Count = 0 Then Exit Sub
 
@@ -750,7 +748,7 @@ L2:
         ' its colours differ.
         mobjAreaStyle.Copy(mobjAreaStyle2)
         mobjAreaStyle2.ForeColor = Me.style2color
-        DirectCast(mobjAreaStyle2.Boundary, Intergraph.GeoMedia.PView.LinearStyle).Color = Me.style2color
+        mobjAreaStyle2.Boundary.Color = Me.style2color
 
     End Sub
 
@@ -1215,7 +1213,7 @@ L1:
     ''' recordset. An empty recordset returns lCountDown unchanged.
     ''' </summary>
     Public Function RS_MarkAll_CountDown(ByVal objRS As Intergraph.GeoMedia.PClient.GRecordset, ByVal lCountDown As Integer, ByVal lNrOfObj As Integer) As Integer
-        Dim lStartCount As Integer
+        Dim lTotal As Integer
         Dim objRSU As New clsRSUtil
         Dim objGeom As Object = Nothing
         Dim strGeom As String
@@ -1226,9 +1224,9 @@ L1:
         Try
             storageService = NOCreateObject("GeoMedia.GeometryStorageService")
 
-            ' Both parameters are reused here: the total moves to lStartCount and lNrOfObj becomes
+            ' Both parameters are reused here: the total moves to lTotal and lNrOfObj becomes
             ' the running counter.
-            lStartCount = lNrOfObj
+            lTotal = lNrOfObj
             lNrOfObj = lCountDown
 
             Call FillAllStyles()
@@ -1251,7 +1249,7 @@ L1:
                             ' step. Marks accumulate because MarkGeometry never clears.
                             MarkGeometry(objGeom, False)
                             lNrOfObj = lNrOfObj + 1
-                            Call StatMess(lNrOfObj & " av " & lStartCount & " er merket.")
+                            Call StatMess(lNrOfObj & " av " & lTotal & " er merket.")
 
                             .MoveNext()
                         Else
@@ -1298,7 +1296,7 @@ L1:
         '-------------------------------------------------
         'Sets the StatusBar string.
         '-------------------------------------------------
-        DirectCast(Gardeto.WinMap.Felles.gobjGeoApp, Intergraph.GeoMedia.GeoMedia.DGMApplication).SetStatusBar(strMess, iFrame)
+        Gardeto.WinMap.Felles.gobjGeoApp.SetStatusBar(strMess, iFrame)
     End Sub
 
     ''' <summary>

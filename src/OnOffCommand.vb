@@ -52,7 +52,7 @@ Public Class OnOffCommand
             textOFF = menutextON
         End If
 
-        Dim toolbars As ToolBars = DirectCast(gobjGeoApp, DGMApplication).ToolBars
+        Dim toolbars As ToolBars = gobjGeoApp.ToolBars
         Dim toolbar As Intergraph.GeoMedia.GeoMedia.ToolBar
         Dim buttons As ToolBarButtons
         Dim button As Intergraph.GeoMedia.GeoMedia.ToolBarButton
@@ -76,7 +76,7 @@ Public Class OnOffCommand
             End If
         Next
 
-        Dim menubars As MenuBars = DirectCast(gobjGeoApp, DGMApplication).MenuBars
+        Dim menubars As MenuBars = gobjGeoApp.MenuBars
         Dim mb As MenuBar
         Dim mis As MenuItems
         Dim mi As Intergraph.GeoMedia.GeoMedia.MenuItem

@@ -71,9 +71,8 @@ Public Class PointDigitizer
     End Sub
 
     Private Sub EventControlKeyUpEvent(ByVal sender As Object, ByVal e As AxIntergraph.GeoMedia.GMEventControlLib._DGMEventControlEvents_KeyUpEvent) Handles _eventcontrol.KeyUpEvent
-        ' 27 is the Escape key code. Cancel is raised after EndDigitizer, so handlers see
-        ' digitizing already ended.
-        If e.keyCode = 27 Then
+        ' Cancel is raised after EndDigitizer, so handlers see digitizing already ended.
+        If e.keyCode = Keys.Escape Then
             EndDigitizer()
             RaiseEvent Cancel()
         Else
@@ -89,9 +88,9 @@ Public Class PointDigitizer
             InitializeDigitizer()
             StartDigitize()
         Else
-            ' Both axes must stay within 0.1 world units (100 / 1000 for X) to count as no
-            ' movement. For example, a move from 10.00 to 10.05 in X and Y is ignored.
-            If Math.Abs(_currentpoint.X - e.worldX) < 100.0 / 1000 And Math.Abs(_currentpoint.Y - e.worldY) < 0.1 Then
+            ' Both axes must stay within 0.1 world units to count as no movement. For example, a
+            ' move from 10.00 to 10.05 in X and Y is ignored.
+            If Math.Abs(_currentpoint.X - e.worldX) < 0.1 And Math.Abs(_currentpoint.Y - e.worldY) < 0.1 Then
                 ' No movement
                 Return
             End If

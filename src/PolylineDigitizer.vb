@@ -67,10 +67,10 @@ Public Class PolylineDigitizer
     End Sub
 
     Private Sub EventControlKeyUpEvent(ByVal sender As System.Object, ByVal e As AxIntergraph.GeoMedia.GMEventControlLib._DGMEventControlEvents_KeyUpEvent) Handles _eventcontrol.KeyUpEvent
-        ' 27 is Escape and 8 is Backspace. Any other key is passed on through KeyUp.
-        If e.keyCode = 27 Then
+        ' Any key other than Escape and Backspace is passed on through KeyUp.
+        If e.keyCode = Keys.Escape Then
             RaiseEvent Cancel()
-        ElseIf e.keyCode = 8 Then
+        ElseIf e.keyCode = Keys.Back Then
             'Backspace - jobber en strek tilbake:
             _digservice.RemoveLastPoint()
             ' Redraws the stretch line from the new last point.
@@ -130,8 +130,6 @@ Public Class PolylineDigitizer
             'Snap tar en del tid, og burde ikke kjøres ofte.
             _currentpoint = SnapPoint(e.worldX, e.worldY, e.worldZ)
             e.mapviewDispatch.HighlightedObjects.Clear()
-            Dim testobjid As Integer
-            If gobjGeoApp.ActiveWindow.MapView.MousePointer = 146 Then testobjid = 1
             'Setter rubberband-markør:
             gobjGeoApp.ActiveWindow.MapView.MousePointer = 126
             ' Stopping and then starting restarts the 100 ms countdown, so the tick fires only

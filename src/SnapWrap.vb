@@ -277,14 +277,11 @@ Public Class SnapWrap
     '########################################################################################################################
     Private Sub SetMapViewMousePointer()
         'Sets mapview mousepointer to correct symbol
-        Dim lngSnapTypes As Integer
-
         Try
             ' Snap types with no Case of their own, including -1, get the non-snap pointer.
-            lngSnapTypes = mlngSnapType
 
             '-- Skjekker om snap er for punkt, kurve eller flate og velger tilhørende symbol
-            Select Case lngSnapTypes
+            Select Case mlngSnapType
                 Case 0
                     '-- Linje
                     mobjMapView.MousePointer = 167

@@ -120,12 +120,12 @@ Public Class TraceDigitizer
 
 
     Private Sub EventControlKeyUpEvent(ByVal sender As System.Object, ByVal e As _DGMEventControlEvents_KeyUpEvent) Handles _eventcontrol.KeyUpEvent
-        ' Escape (27) cleans up before cancelling. Backspace (8) removes the last point.
-        If e.keyCode = 27 Then
+        ' Escape cleans up before cancelling. Backspace removes the last point.
+        If e.keyCode = Keys.Escape Then
             Cleanup()
             RaiseEvent Cancel()
 
-        ElseIf e.keyCode = 8 Then
+        ElseIf e.keyCode = Keys.Back Then
             ' Backspace
             _digservice.RemoveLastPoint()
             RubberBand(_currentpoint)

@@ -12,27 +12,27 @@ Public Module FormExtensions
         Dim formsettingliste As String = position
         ' Entries are separated by ";" and fields by ",". An empty string yields one empty entry,
         ' which changes nothing.
-        For Each indivdudsetning As String In formsettingliste.Split(";")
-            Dim dude As String() = indivdudsetning.Split(",")
+        For Each entry As String In formsettingliste.Split(";")
+            Dim fields As String() = entry.Split(",")
             With theform
-                If dude.Length > 0 Then
+                If fields.Length > 0 Then
                     ' An empty name field applies the entry to any form.
-                    If dude(0) = .Name Or dude(0) = "" Then
-                        If dude.Length >= 2 Then
-                            If dude(1) = "max" Then
+                    If fields(0) = .Name Or fields(0) = "" Then
+                        If fields.Length >= 2 Then
+                            If fields(1) = "max" Then
                                 Dim screenname As String = ""
-                                If dude.Length > 2 Then screenname = dude(2)
+                                If fields.Length > 2 Then screenname = fields(2)
                                 ' The form is centred on the saved monitor before maximising so
                                 ' that it maximises there. An unknown or empty monitor name falls
                                 ' back to the primary screen.
                                 CenterOnScreen(theform, screenname)
                                 .WindowState = FormWindowState.Maximized
                             Else
-                                If dude.Length >= 5 Then
-                                    Dim pleft As Integer = OleDbExtensions.String2Integer(dude(1))
-                                    Dim ptop As Integer = OleDbExtensions.String2Integer(dude(2))
-                                    Dim pleft2 As Integer = OleDbExtensions.String2Integer(dude(3))
-                                    Dim ptop2 As Integer = OleDbExtensions.String2Integer(dude(4))
+                                If fields.Length >= 5 Then
+                                    Dim pleft As Integer = OleDbExtensions.String2Integer(fields(1))
+                                    Dim ptop As Integer = OleDbExtensions.String2Integer(fields(2))
+                                    Dim pwidth As Integer = OleDbExtensions.String2Integer(fields(3))
+                                    Dim pheight As Integer = OleDbExtensions.String2Integer(fields(4))
                                     Dim screenleft As Integer = -1
                                     Dim screentop As Integer = -1
                                     Dim screenwidth As Integer = -1
@@ -48,9 +48,9 @@ Public Module FormExtensions
                                     ' second monitor is there.
                                     If pleft >= screenleft And ptop >= screentop And _
                                     pleft < screenleft + screenwidth And ptop < screentop + screenheight And _
-                                    pleft2 <= screenwidth And ptop2 <= screenheight Then
+                                    pwidth <= screenwidth And pheight <= screenheight Then
                                         .Left = pleft : .Top = ptop
-                                        .Width = pleft2 : .Height = ptop2
+                                        .Width = pwidth : .Height = pheight
                                     End If
                                 End If
                                 ' Normal is set even when the saved bounds were rejected or
@@ -62,7 +62,7 @@ Public Module FormExtensions
                     Else
                         ' Entries for other forms are skipped. The name of the last one seen is
                         ' returned.
-                        lastform = dude(0)
+                        lastform = fields(0)
                     End If
                 End If
             End With
@@ -85,7 +85,7 @@ Public Module FormExtensions
                     If .IsMdiChild Then
                         formsetting = .Name & ",max"
                     Else
-                        formsetting = .Name & ",max," & Screen.FromControl(CType(theform, Control)).DeviceName
+                        formsetting = .Name & ",max," & Screen.FromControl(theform).DeviceName
                     End If
 
             End Select
@@ -105,7 +105,7 @@ Public Module FormExtensions
                             Optional ByVal appname As String = "")
         Dim formsetting As String = GetFormPosition(theform)
         If appname = "" Then appname = theform.Name
-        SaveSetting(appname, "FormPosition", theform.Name, CStr(formsetting))
+        SaveSetting(appname, "FormPosition", theform.Name, formsetting)
     End Sub
 
 

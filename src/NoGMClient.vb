@@ -103,8 +103,8 @@ error_handler:
 ByRef strTable As String, ByRef strFilterIds As String, ByRef strFilterField As String, Optional ByVal bTransform As Boolean = True) As GRecordset
 
         On Error GoTo error_handler
-        Dim nTools As Integer
-        Dim str As Integer
+        Dim nChunk As Integer
+        Dim pos As Integer
         Dim n As Integer
         Dim nAntArrItem As Integer
         Dim nAntGjen As Integer
@@ -130,20 +130,20 @@ ByRef strTable As String, ByRef strFilterIds As String, ByRef strFilterField As 
         nAntGjen = Int((nAntArrItem - 1) / nLimit) + 1
         n = 0
         m = nLimit
-        For nTools = 1 To nAntGjen
+        For nChunk = 1 To nAntGjen
             ' The last chunk takes whatever remains, for example 2500 - 2 * 1000 = 500 IDs, so the
             ' index never passes the array end.
-            If nTools = nAntGjen Then m = nAntArrItem - (nTools - 1) * nLimit
+            If nChunk = nAntGjen Then m = nAntArrItem - (nChunk - 1) * nLimit
             strWhere = ""
             For n = 0 To m - 1
                 ' The offset into the whole list is (chunk - 1) * nLimit + n. For the third chunk
                 ' this covers indices 2000 to 2499.
-                strWhere = strWhere & astrListeIDs(((nTools - 1) * nLimit) + n) & ","
+                strWhere = strWhere & astrListeIDs(((nChunk - 1) * nLimit) + n) & ","
             Next n
 
             'Remove "," at the end
-            str = InStrRev(strWhere, ",")
-            If str > 0 Then strWhere = Left(strWhere, str - 1)
+            pos = InStrRev(strWhere, ",")
+            If pos > 0 Then strWhere = Left(strWhere, pos - 1)
             ' IDs are pasted into the SQL verbatim, so each entry must already be a valid literal
             ' for strFilterField.
             strWhere = strFilterField & " IN (" & strWhere & ")"

@@ -173,7 +173,7 @@ Public Class OpenNIS
     Public Shared NIS_USE_ARCHIVE As Short = 1
     Public Shared NIS_USE_CABLE_EDITOR As Short = 2
     Public Shared NIS_USE_COMPONENT_EDITOR As Short = 4
-    Public Shared NIS_USEMapElConnection_EDITOR As Short = 8
+    Public Shared NIS_USE_CONN_EDITOR As Short = 8
 
 
     Public Shared NIS_MAXNO_CABLES_IN_SECTION As Short = 250
@@ -193,7 +193,6 @@ Public Class OpenNIS
     End Sub
     Public Shared Function MyCSng(ByVal instring As String) As Single
         Try
-            Dim val As Single = 0
             ' Example with Comma True: "3.2" becomes "3,2" and parses to 3.2. Only the point
             ' is swapped; text that already uses "," passes through unchanged.
             If Comma Then
@@ -208,7 +207,6 @@ Public Class OpenNIS
     End Function
     Public Shared Function MyCDbl(ByVal instring As String) As Double
         Try
-            Dim val As Double = 0
             If Comma Then
                 instring = Replace(instring, ".", ",")
             End If
@@ -315,17 +313,17 @@ Public Class OpenNIS
     Public Shared Function GetField(ByVal rs As GRecordset, ByVal FieldName As String, ByVal TableName As String) As GField
         On Error GoTo ErrHandler
 
-        Dim tbl As GField = Nothing
+        Dim fld As GField = Nothing
 
         ' Both the source table and the source field are compared case-insensitively. The
         ' returned field carries the recordset's own name for that column, which may differ
         ' from FieldName. Nothing is returned when no field matches.
-        For Each tbl In rs.GFields
-            With tbl
+        For Each fld In rs.GFields
+            With fld
                 If StrComp(.SourceTable, TableName, CompareMethod.Text) = 0 And StrComp(.SourceField, FieldName, CompareMethod.Text) = 0 Then
-                    GetField = tbl
+                    GetField = fld
                     ' The returned field is not released; the caller uses it.
-                    tbl = Nothing
+                    fld = Nothing
                     GoTo nextpart
                 End If
             End With
@@ -334,7 +332,7 @@ Public Class OpenNIS
         GetField = Nothing
 
 nextpart:
-        modUtilGM.NOFinalReleaseComObject(tbl)
+        modUtilGM.NOFinalReleaseComObject(fld)
 
         Exit Function
 
@@ -502,7 +500,7 @@ FinalRelease:
 
         Try
             mobjDoc = gobjGeoApp.Document
-            mobjConns = CType(mobjDoc, Intergraph.GeoMedia.GeoMedia.Document).Connections
+            mobjConns = mobjDoc.Connections
             ' The data source must be named exactly "Elbase"; when it is not found a message
             ' is shown and Nothing is returned.
             MapElConnection = mobjConns.Item("Elbase")
@@ -524,7 +522,7 @@ FinalRelease:
 
         Try
             mobjDoc = gobjGeoApp.Document
-            mobjConns = CType(mobjDoc, Intergraph.GeoMedia.GeoMedia.Document).Connections
+            mobjConns = mobjDoc.Connections
             ' Same lookup as MapElConnection but with no prompt when the source is missing;
             ' SetDbType relies on this.
             MapElConnection2 = mobjConns.Item("Elbase")
@@ -545,7 +543,7 @@ FinalRelease:
 
         Try
             mobjDoc = gobjGeoApp.Document
-            mobjConns = CType(mobjDoc, Intergraph.GeoMedia.GeoMedia.Document).Connections
+            mobjConns = mobjDoc.Connections
             ' SetDbType falls back to this connection when Elbase is not found.
             MapVaConnection2 = mobjConns.Item("WinMap VA") 'hardkodet navn..
         Catch ex As Exception
@@ -1197,7 +1195,7 @@ ErrHandler:
         If gobjGeoApp Is Nothing Then
             Return Nothing
         End If
-        mobjGeoDocument = CType(gobjGeoApp.Document, Intergraph.GeoMedia.GeoMedia.Document)
+        mobjGeoDocument = gobjGeoApp.Document
         If mobjGeoDocument Is Nothing Then
             Return Nothing
         End If
@@ -1259,7 +1257,7 @@ ErrHandler:
         If gobjGeoApp Is Nothing Then
             Return ret_val
         End If
-        mobjGeoDocument = CType(gobjGeoApp.Document, Intergraph.GeoMedia.GeoMedia.Document)
+        mobjGeoDocument = gobjGeoApp.Document
         ' Nothing is returned here, but an empty list when there is no application, so callers
         ' must handle both.
         If mobjGeoDocument Is Nothing Then
@@ -1355,7 +1353,7 @@ ErrHandler:
         Dim motSmartLocate As SmartLocateService = modUtilGM.NOCreateObject("GeoMedia.SmartLocateService")
         motSmartLocate.PixelTolerance = GetPixelToleranceSnap()
         Dim geomObj As Intergraph.GeoMedia.PView.GeometryObject
-        Dim locateFeaturerecordset As String
+        Dim featureclass As String
 
         motLocatedObjects = modUtilGM.NOCreateComObject("GeoMedia.LocatedObjectsCollection")
         With spMonikerPoint.Origin
@@ -1386,11 +1384,11 @@ ErrHandler:
 
             modUtilGM.NOReleaseComObject(rso)
             modUtilGM.NOReleaseComObject(geoo)
-            locateFeaturerecordset = GeoMediaExtensions.FeatureClass(motRS)
+            featureclass = GeoMediaExtensions.FeatureClass(motRS)
             ' Unlike GetSelectedObjects, this match is case-sensitive: class names must be
             ' given exactly as FeatureClass returns them. When featureclasses is Nothing,
             ' every located feature is returned.
-            If featureclasses Is Nothing OrElse Array.IndexOf(featureclasses, locateFeaturerecordset) >= 0 Then
+            If featureclasses Is Nothing OrElse Array.IndexOf(featureclasses, featureclass) >= 0 Then
                 lst_ret.Add(motRS)
             End If
 

@@ -64,7 +64,7 @@ Public Class RunningObjectTable
     <CLSCompliant(False)> _
     Public Shared Function GetGeomediaProcess() As Intergraph.GeoMedia.GeoMedia.Application
         Dim currentWinProcess As Process = Process.GetCurrentProcess()
-        Dim idCurrentWinProcess As IntPtr = currentWinProcess.MainWindowHandle
+        Dim currentMainWindowHandle As IntPtr = currentWinProcess.MainWindowHandle
         Dim mapwinGeomediaApp As Intergraph.GeoMedia.GeoMedia.Application = Nothing
 
         Dim oGmApps As List(Of Intergraph.GeoMedia.GeoMedia.Application) = GetGeomediaInstances()
@@ -73,9 +73,9 @@ Public Class RunningObjectTable
                 mapwinGeomediaApp = oGmApps.Item(g)
                 ' The value read is a window handle, so a match needs the current process's main
                 ' window to be the GeoMedia main window.
-                Dim gmprocessid As Integer = CType(mapwinGeomediaApp, Intergraph.GeoMedia.GeoMedia.DGMApplication).AppMainhWnd
-                Dim ipg As IntPtr = New IntPtr(gmprocessid)
-                If ipg = idCurrentWinProcess Then
+                Dim gmMainhWnd As Integer = mapwinGeomediaApp.AppMainhWnd
+                Dim gmMainWindowHandle As IntPtr = New IntPtr(gmMainhWnd)
+                If gmMainWindowHandle = currentMainWindowHandle Then
                     Exit For
                 End If
                 ' Applications that do not match are released here; the matching one is returned

@@ -265,7 +265,7 @@ Public Class TekOkLink
     ''' left as passed. gisid stays -1 when no connection can be made or nothing is found.
     ''' </summary>
     Public Shared Sub GISIDFromAnleggsdelerID(ByVal connection As Connection, ByVal anleggsdelerid As Integer, ByRef gisid As Integer, ByRef tablename As String)
-        Dim anleggsdeltypeid As New Integer
+        Dim anleggsdeltypeid As Integer
         Dim ListKnutepunkt As String() = {PunktTabeller, SnittTabeller}
         Dim ListLinje As String() = {SkareTabeller, TraseTabeller, SnittTabeller}
         Dim connTekOk As OleDbConnection = GetOleDbConnection(connection)
@@ -289,10 +289,10 @@ Public Class TekOkLink
                 ' Example: for "GNIS_Skare\NIS_TekOkSkare_Link" this becomes "SELECT GNIS_Skare.ID
                 ' FROM NIS_TekOkSkare_Link INNER JOIN GNIS_Skare ON NIS_TekOkSkare_Link.GIS_ID =
                 ' GNIS_Skare.ID  Where NIS_TekOkSkare_Link.OBJEKT_ID=<id>".
-                Dim sqlsql = QueryGISID & sql
-                sqlsql = sqlsql.Replace("\G", s.Split("\")(0))
-                sqlsql = sqlsql.Replace("\L", s.Split("\")(1))
-                reader = connTekOk.ExecuteSingle(sqlsql)
+                Dim query = QueryGISID & sql
+                query = query.Replace("\G", s.Split("\")(0))
+                query = query.Replace("\L", s.Split("\")(1))
+                reader = connTekOk.ExecuteSingle(query)
                 If reader.HasData Then
                     gisid = reader.GetInteger()
                     tablename = s.Split("\")(0)
@@ -329,13 +329,13 @@ Public Class TekOkLink
     ''' are searched as points.
     ''' </summary>
     Public Shared Function GetAnleggsdeltyperID(ByVal oledbconnection As OleDbConnection, ByVal anleggsdelerid As Integer) As Integer
-        Dim tableid As Integer = -1
+        Dim anleggsdeltypeid As Integer = -1
         Dim reader = oledbconnection.ExecuteSingle("Select AnleggsdeltyperID from Anleggsdeler  Where ID=" & anleggsdelerid)
         If reader.HasData Then
-            tableid = reader.GetInteger()
+            anleggsdeltypeid = reader.GetInteger()
         End If
         If Not reader Is Nothing Then reader.Close()
-        Return tableid
+        Return anleggsdeltypeid
     End Function
 
 
@@ -394,10 +394,10 @@ Public Class TekOkLink
             End If
         End If
         If (Not DBConnString = "") Then
-            Dim OOeledbconnection As New OleDbConnection
-            OOeledbconnection.ConnectionString = DBConnString
-            OOeledbconnection.Open()
-            Return OOeledbconnection
+            Dim oledbconnection As New OleDbConnection
+            oledbconnection.ConnectionString = DBConnString
+            oledbconnection.Open()
+            Return oledbconnection
         Else
             Return Nothing
         End If
